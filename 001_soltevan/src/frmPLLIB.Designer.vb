@@ -3,6 +3,45 @@ Option Explicit On
 Partial Public Class frmPLLIB
 	Inherits System.Windows.Forms.Form
 #Region "ñÅÉÅjÉÖÅ["
+	Private components As System.ComponentModel.IContainer
+	Friend WithEvents dsPLLIB As System.Data.DataSet
+	Friend WithEvents DataColumn3 As System.Data.DataColumn
+	Friend WithEvents DataColumn4 As System.Data.DataColumn
+	Friend WithEvents DataColumn5 As System.Data.DataColumn
+	Friend WithEvents DataColumn6 As System.Data.DataColumn
+	Friend WithEvents DataColumn7 As System.Data.DataColumn
+	Friend WithEvents DataColumn9 As System.Data.DataColumn
+	Friend WithEvents DataColumn11 As System.Data.DataColumn
+	Friend WithEvents DataColumn12 As System.Data.DataColumn
+	Friend WithEvents DataColumn13 As System.Data.DataColumn
+	Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+	Friend WithEvents DataGridTextBoxColumn1 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn2 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn3 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn4 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn5 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn6 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn7 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn8 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents DataGridTextBoxColumn9 As System.Windows.Forms.DataGridTextBoxColumn
+	Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+	Friend WithEvents MenuItemFile As System.Windows.Forms.MenuItem
+	Friend WithEvents MenuItemFolder As System.Windows.Forms.MenuItem
+	Friend WithEvents MenuItemListOpen As System.Windows.Forms.MenuItem
+	Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+	Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+	Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+	Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+	Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
+	Friend WithEvents mniOpen As System.Windows.Forms.MenuItem
+	Friend WithEvents mniPgm As System.Windows.Forms.MenuItem
+	Friend WithEvents mniExp As System.Windows.Forms.MenuItem
+	Friend WithEvents mniFilter As System.Windows.Forms.MenuItem
+	Friend WithEvents mniFilterCancel As System.Windows.Forms.MenuItem
+	Friend WithEvents mniDelete As System.Windows.Forms.MenuItem
+	Friend WithEvents mniAllSelect As System.Windows.Forms.MenuItem
+	Friend WithEvents mniListOpen As System.Windows.Forms.MenuItem
+	Friend WithEvents mniListSave As System.Windows.Forms.MenuItem
 	Friend WithEvents MenuItemNew As System.Windows.Forms.MenuItem
 	Friend WithEvents MenuItemListSave As System.Windows.Forms.MenuItem
 	Friend WithEvents MenuItemSaveName As System.Windows.Forms.MenuItem

@@ -3,6 +3,14 @@ Partial Public Class frmPLLIB
 
 #Region " Windows フォーム デザイナで生成されたコード "
 
+  Public Sub New()
+    MyBase.New()
+
+    'この呼び出しは Windows フォーム デザイナで必要です。
+    InitializeComponent()
+
+  End Sub
+
   '注意: 以下のプロシージャは Windows フォーム デザイナで必要です。
   'Windows フォーム デザイナを使用して変更できます。  
   'コード エディタを使って変更しないでください。
