@@ -64,6 +64,20 @@ Public Class DataGridEx
     End Property
 
     ' *******************************************************************************
+    '　機能：　現在行 (行が無いときは -1。Mono の DataGrid はそのときも 0 を返す)
+    ' *******************************************************************************
+    Public Shadows Property CurrentRowIndex() As Integer
+        Get
+            Dim Pos As Integer = MyBase.CurrentRowIndex
+            If Pos >= 0 AndAlso Pos >= Me.BindingContext(Me.DataSource, Me.DataMember).Count Then Return -1
+            Return Pos
+        End Get
+        Set(ByVal Value As Integer)
+            MyBase.CurrentRowIndex = Value
+        End Set
+    End Property
+
+    ' *******************************************************************************
     '　機能：　描画処理
     ' *******************************************************************************
     Protected Overloads Overrides Sub OnPaint( _
@@ -73,9 +87,10 @@ Public Class DataGridEx
         ' 編集不可のとき
         If Not AllowEdit_ Then
             ' CurrentRowIndex is -1 with no rows, hence the check. AllowEdit_ starts False, so by
-            ' default the current row is reselected on every paint and stays highlighted.
+            ' default the current row is reselected on paint and stays highlighted; an already
+            ' selected row is left alone, as Mono's Select repaints it every time.
             Pos = Me.CurrentRowIndex
-            If Pos >= 0 Then Me.Select(Pos)
+            If Pos >= 0 AndAlso Not Me.IsSelected(Pos) Then Me.Select(Pos)
         End If
 
         MyBase.OnPaint(pe)

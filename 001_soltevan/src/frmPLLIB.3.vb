@@ -11,7 +11,7 @@ Partial Public Class frmPLLIB
     Private bMultiOpen As Boolean
 
     Private u番組初期値 As clsPLAYLIST取得.番組
-    Private bColHide() As Boolean
+    Private bColHide(COL_NUM) As Boolean
 
     Friend WithEvents DataTable1 As System.Data.DataTable
     Friend WithEvents dgrPLLIB As DataGridEx
@@ -300,7 +300,7 @@ Partial Public Class frmPLLIB
             If dgrPLLIB.IsSelected(i) Then CountSelectedRow += 1
         Next
     End Function
-    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemDelete.Click
+    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemDelete.Click, btnDelete.Click, mniDelete.Click
         Dim i As Integer
         Dim rowCount As Integer = dgrPLLIB.BindingContext(dgrPLLIB.DataSource, dgrPLLIB.DataMember).Count
         Dim bAry() As Boolean
@@ -320,7 +320,7 @@ Partial Public Class frmPLLIB
 #End Region
 
 #Region "ストリームオープン"
-    Private Sub dgrPLLIB_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgrPLLIB_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgrPLLIB.DoubleClick
         Dim ht As DataGrid.HitTestInfo
         Dim cp As Point = dgrPLLIB.PointToClient(Cursor.Position)
 
@@ -349,7 +349,7 @@ Partial Public Class frmPLLIB
 #End Region
 
 #Region "リスト開く"
-    Private Sub btnListOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemListOpenAdd.Click
+    Private Sub btnListOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemListOpenAdd.Click, btnListOpen.Click, mniListOpen.Click, MenuItemListOpen.Click
         '変更があるか
         If Me.CheckSave Then Exit Sub
 
@@ -455,7 +455,7 @@ lblError:
 #End Region
 
 #Region "リスト保存"
-    Private Sub btnListSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSaveName.Click
+    Private Sub btnListSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSaveName.Click, btnListSave.Click, mniListSave.Click
         SaveList(sender)
         b編集 = False
     End Sub

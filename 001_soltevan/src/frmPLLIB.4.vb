@@ -29,7 +29,7 @@ Partial Public Class frmPLLIB
     Dim bAddHandler番組情報 As Boolean
     Dim nWid番組情報 As Integer
     Dim nHei番組情報 As Integer
-    Dim sColName() As String
+    Dim sColName(COL_NUM) As String
 
     ''' <summary>
     ''' Set while files are loading, to skip per-row detail updates.
@@ -251,7 +251,7 @@ Partial Public Class frmPLLIB
 
 
     Private Sub dgrPLLIB_CmdKeyEvent(ByVal keyData As System.Windows.Forms.Keys, _
-                                    ByRef Cancel As Boolean)
+                                    ByRef Cancel As Boolean) Handles dgrPLLIB.CmdKeyEvent
         ' With editing on and the current row unselected, Enter commits edits through
         ' AcceptChanges, which marks every row Unchanged. Otherwise Enter either closes the window
         ' or plays the stream.
@@ -564,7 +564,7 @@ Partial Public Class frmPLLIB
     End Sub
 
     'メインウィンドウが移動した時は、まとめて移動する
-    Private Sub frmPLLIB_Move(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPLLIB_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Move
         Move番組情報()
     End Sub
 

@@ -15,11 +15,11 @@ Partial Public Class frmPLLIB
     Private nWid As Integer
     Private nHei As Integer
 
-    Private nColWid() As Integer
+    Private nColWid(COL_NUM) As Integer
     Friend WithEvents StatusBar1 As System.Windows.Forms.StatusBar
     Friend WithEvents cmn As System.Windows.Forms.ContextMenu
 
-    Private Sub frmPLLIB_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmPLLIB_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim r As Integer
         Try
             ' The binding count is the number of rows in the current filtered view. If a filter
@@ -91,23 +91,23 @@ Partial Public Class frmPLLIB
             oIni.SetIniString("番組情報_高さ", CStr(nHei番組情報))
 
             oIni.Section = "表示"
-            oIni.SetIniString("編集モード", CStr(MenuItemAllowEdit.Checked))
-            oIni.SetIniString("番組情報", CStr(MenuItemInfo.Checked))
-            oIni.SetIniString("ツールチップ", CStr(bToolTipPLLib))
-            oIni.SetIniString("ARIB外字表示", CStr(MenuItemAribGaijiOut.Checked))
-            oIni.SetIniString("ファイル名タイトルのみ", CStr(bファイル名称タイトルのみ))
+            oIni.SetIniString("編集モード", CInt(MenuItemAllowEdit.Checked))
+            oIni.SetIniString("番組情報", CInt(MenuItemInfo.Checked))
+            oIni.SetIniString("ツールチップ", CInt(bToolTipPLLib))
+            oIni.SetIniString("ARIB外字表示", CInt(MenuItemAribGaijiOut.Checked))
+            oIni.SetIniString("ファイル名タイトルのみ", CInt(bファイル名称タイトルのみ))
 
             oIni.Section = "オプション"
             oIni.SetIniString("マージ方法", CStr(uマージ方法))
-            oIni.SetIniString("ファイル名一括変更通番抑止", CStr(bファイル名一括変更通番抑止))
-            oIni.SetIniString("番組情報画面表示位置連動", CStr(b番組情報画面表示位置連動))
+            oIni.SetIniString("ファイル名一括変更通番抑止", CInt(bファイル名一括変更通番抑止))
+            oIni.SetIniString("番組情報画面表示位置連動", CInt(b番組情報画面表示位置連動))
 
             oIni.SetIniString("フォント", sFontPLLib)
             oIni.SetIniString("番組情報画面フォントサイズ", CStr(n番組情報画面FontSize))
-            oIni.SetIniString("ツールチップにセルの内容のみを表示", CStr(bToolTipCellOnly))
+            oIni.SetIniString("ツールチップにセルの内容のみを表示", CInt(bToolTipCellOnly))
             oIni.SetIniString("ツールチップ表示開始列", CStr(nツールチップ表示開始列))
             oIni.SetIniString("ツールチップ表示時間", CStr(nツールチップ表示時間))
-            oIni.SetIniString("STREAM情報自動取得", CStr(bAutoStreamInfo))
+            oIni.SetIniString("STREAM情報自動取得", CInt(bAutoStreamInfo))
             oIni.SetIniString("STREAM情報取得位置", CStr(nSTREAM情報取得位置))
 
 
@@ -118,12 +118,12 @@ Partial Public Class frmPLLIB
             Dim i As Integer
             oIni.Section = "カラム表示"
             For i = 0 To nColCount
-                oIni.SetIniString(sColName(i), CStr(bColHide(i)))
+                oIni.SetIniString(sColName(i), CInt(bColHide(i)))
             Next i
 
             oIni.Section = "カラム幅自動調節"
             For i = 0 To nColCount
-                oIni.SetIniString(sColName(i), CStr(bAutoSize(i)))
+                oIni.SetIniString(sColName(i), CInt(bAutoSize(i)))
             Next i
 
             oIni.Section = "カラム幅"
@@ -138,7 +138,7 @@ Partial Public Class frmPLLIB
 
             oIni.Section = "STREAM情報取得対象カラム"
             For i = 0 To nColCount
-                oIni.SetIniString(sColName(i), CStr(bStreamInfo(i)))
+                oIni.SetIniString(sColName(i), CInt(bStreamInfo(i)))
             Next i
 
             ' A child window is hidden rather than closed, so the instance can be shown again.
@@ -153,7 +153,7 @@ Partial Public Class frmPLLIB
         End Try
     End Sub
 
-    Private Sub frmPLLIB_Closed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPLLIB_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
     End Sub
 
     Private Sub MenuItemMenuItemVer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemVer.Click
@@ -162,7 +162,7 @@ Partial Public Class frmPLLIB
         TopMost番組情報(True)
     End Sub
 
-    Private Sub frmPLLIB_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub frmPLLIB_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
         Try
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
                 e.Effect = DragDropEffects.Copy
@@ -172,7 +172,7 @@ Partial Public Class frmPLLIB
         End Try
     End Sub
 
-    Private Sub frmPLLIB_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub frmPLLIB_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragDrop
         Try
             Dim myFiles() As String
             myFiles = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
@@ -188,7 +188,7 @@ Partial Public Class frmPLLIB
         common.bARIB外字出力 = bFlg
     End Sub
 
-    Private Sub frmPLLIB_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPLLIB_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
     End Sub
 
     Private Sub MenuItemRename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemRename.Click, mniRename.Click
@@ -396,7 +396,7 @@ END_SUB:
         TopMost番組情報(True)
     End Sub
 
-    Private Sub DataTable1_RowDeleting(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
+    Private Sub DataTable1_RowDeleting(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles DataTable1.RowDeleting
         b編集 = True
         ' RowDeleting fires before the row is removed. A count of 1 or less means the last row is
         ' going, so the grid is disabled while empty and RowChanged enables it again.
@@ -405,7 +405,7 @@ END_SUB:
         End If
     End Sub
 
-    Private Sub DataTable1_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
+    Private Sub DataTable1_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles DataTable1.RowChanged
         b編集 = True
         If Me.dgrPLLIB.Enabled = False Then
             Me.dgrPLLIB.Enabled = True
@@ -413,7 +413,7 @@ END_SUB:
         End If
     End Sub
 
-    Private Sub DataTable1_ColumnChanged(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs)
+    Private Sub DataTable1_ColumnChanged(ByVal sender As Object, ByVal e As System.Data.DataColumnChangeEventArgs) Handles DataTable1.ColumnChanged
         b編集 = True
     End Sub
 
@@ -470,7 +470,7 @@ END_SUB:
         End Try
     End Sub
 
-    Private Sub MenuItemFile_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemEdit.Popup, MenuItemExe.Popup, MenuItemView.Popup
+    Private Sub MenuItemFile_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemEdit.Popup, MenuItemExe.Popup, MenuItemView.Popup, MenuItemFile.Popup
         Dim n As Integer = Me.dgrPLLIB.CurrentRowIndex
         If n < 0 Then
             Exit Sub
@@ -481,7 +481,7 @@ END_SUB:
         Me.dgrPLLIB.EndEdit(cs, n, False)
     End Sub
 
-    Private Sub mniCol00_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mniCol02.Click, mniCol03.Click, mniCol04.Click, mniCol05.Click, mniCol07.Click, mniCol08.Click, mniCol09.Click, mniCol10.Click, mniCol11.Click, mniCol12.Click, mniCol00.Click, mniCol13.Click, mniCol14.Click, mniCol15.Click, mniCol06.Click
+    Private Sub mniCol00_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mniCol02.Click, mniCol03.Click, mniCol04.Click, mniCol05.Click, mniCol07.Click, mniCol08.Click, mniCol09.Click, mniCol10.Click, mniCol11.Click, mniCol12.Click, mniCol00.Click, mniCol13.Click, mniCol14.Click, mniCol15.Click, mniCol06.Click, mniCol16.Click
         ' sender.index is the item's position in its menu, so the menu order must match the column
         ' indexes. The menu does not toggle Checked by itself, so the old checked (visible) state
         ' becomes the new hidden flag.
@@ -492,7 +492,7 @@ END_SUB:
         SetColumnWidth(Me.dgrPLLIB, idx, IIf(sender.Checked, nColWid(idx), 0))
     End Sub
 
-    Private Sub dgrPLLIB_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub dgrPLLIB_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgrPLLIB.MouseDown
         ' マウスのクリック座標を取得する  
         ' 列見出しを右クリックしたかどうか調べる  
         If Me.dgrPLLIB.HitTest(New Point(e.X, e.Y)).Type = DataGrid.HitTestType.ColumnHeader _

@@ -74,11 +74,11 @@ Partial Public Class frmPLLIB
         End If
         dgrPLLIB.Item(nRow, nCol) = s
     End Sub
-    Private Sub frmPLLIB_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPLLIB_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
         If frm番組情報ins Is Nothing Then Exit Sub
         frm番組情報ins.TopMost = Me.Visible
     End Sub
-    Public Sub StatusBar1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Public Sub StatusBar1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles StatusBar1.MouseWheel
         ' Over the status bar the wheel always moves rows; elsewhere only with Shift held and Ctrl
         ' released.
         If sender.Name = "StatusBar1" Then
@@ -107,7 +107,7 @@ Partial Public Class frmPLLIB
         End Select
     End Sub
 
-    Private Sub StatusBar1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles frm番組情報ins.MouseDown
+    Private Sub StatusBar1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles frm番組情報ins.MouseDown, StatusBar1.MouseDown
         Select Case e.Button
             ' Back steps up one row and forward steps down one row, matching the wheel directions.
             Case MouseButtons.XButton1 ' 戻る

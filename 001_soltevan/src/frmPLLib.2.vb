@@ -49,7 +49,7 @@ Partial Public Class frmPLLIB
 #Region "Formイベント"
 
 #Region "Form_Load"
-    Private Sub frmPLLIB_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPLLIB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim WorkOnMe As Windows.Forms.Control
         Dim i, L, T, H, W As Integer
         ' Loops that run 0 To c cover every column except the table's last one.
@@ -306,13 +306,13 @@ Partial Public Class frmPLLIB
 #End Region
 
 #Region "btnOpen_Cick"
-    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemOpen.Click
+    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemOpen.Click, btnOpen.Click, mniOpen.Click
         Call OpenStream()
     End Sub
 #End Region
 
 #Region "btnExp_Click"
-    Private Sub btnExp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemExp.Click
+    Private Sub btnExp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemExp.Click, btnExp.Click, mniExp.Click
         Dim sFileName As String
         Dim r As Integer = dgrPLLIB.CurrentRowIndex
         If r < 0 Then
@@ -340,7 +340,7 @@ Partial Public Class frmPLLIB
 #End Region
 
 #Region "btnPgm_Click"
-    Private Sub btnPgm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemPgm.Click
+    Private Sub btnPgm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemPgm.Click, btnPgm.Click, mniPgm.Click
         Dim r As Integer = dgrPLLIB.CurrentRowIndex
         If r < 0 Then
             Exit Sub
@@ -381,7 +381,7 @@ Partial Public Class frmPLLIB
 
 #Region "btnEnd_Click"
 
-    Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemEnd.Click
+    Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemEnd.Click, btnEnd.Click
         ' As a child window the form is hidden rather than closed, so the caller can still read
         ' b番組情報選択 and the selection.
         If b子画面 Then
@@ -393,13 +393,13 @@ Partial Public Class frmPLLIB
     End Sub
 #End Region
 
-    Private Sub dgrPLLIB_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgrPLLIB_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgrPLLIB.CurrentCellChanged
         ShowCurrentRowData()
     End Sub
 
 #Region "FORM:サイズ変更イベント"
 
-    Private Sub frmPLLIB_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmPLLIB_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         SetTextWidth()
 
         Move番組情報()
@@ -462,17 +462,17 @@ Partial Public Class frmPLLIB
     End Sub
 #End Region
 
-    Private Sub txt番組名_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txt番組名_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt番組名.GotFocus
 
     End Sub
 
-    Private Sub txtStream_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtStream_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtStream.Click
 
     End Sub
 
 #Region "btnAllSelect_Click"
 
-    Private Sub btnAllSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAllSelect.Click
+    Private Sub btnAllSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAllSelect.Click, btnAllSelect.Click, mniAllSelect.Click
         '全行選択
         Dim lngRowCount As Integer
         For lngRowCount = 0 To DataTable1.DefaultView.Count - 1
@@ -483,7 +483,7 @@ Partial Public Class frmPLLIB
 #End Region
 
 #Region "btnFilter_Click"
-    Private Sub btnFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFilter.Click
+    Private Sub btnFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFilter.Click, btnFilter.Click, mniFilter.Click
         Dim CT As DataGridTableStyle
         Dim colNo As Integer
         Dim c As Integer
@@ -521,7 +521,7 @@ Partial Public Class frmPLLIB
 #End Region
 
 #Region "btnFilterCancel_Click"
-    Private Sub btnFilterCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFilterCancel.Click
+    Private Sub btnFilterCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFilterCancel.Click, btnFilterCancel.Click, mniFilterCancel.Click
         CancelFiter()
         ShowCount()
         dgrPLLIB.Focus()
@@ -547,7 +547,7 @@ Partial Public Class frmPLLIB
 #Region "フォルダ再帰検索処理"
 
 #Region "btnFolder_Click"
-    Private Sub btnFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFolder.Click, MenuItemFolder.Click
         Dim s As String
         ' Topmost is dropped while the dialog is open so the info window cannot cover it.
         TopMost番組情報(False)
