@@ -1306,11 +1306,11 @@ Module mod字幕抽出
                                             If nACPS_Y > nACPS_Y_WK Or _
                                                 nACPS_X <= nACPS_X_WK Then
                                                 WriteString(Addr, X, 0, vbCrLf)
-                                                WriteString(Addr, X, 0, StrDup(Int(nACPS_X / 40), "　"))
-                                                WriteString(Addr, X, 0, StrDup(Int((nACPS_X Mod 40) / 20), " "))
+                                                WriteString(Addr, X, 0, StrDup(nACPS_X \ 40, "　"))
+                                                WriteString(Addr, X, 0, StrDup((nACPS_X Mod 40) \ 20, " "))
                                             Else
-                                                WriteString(Addr, X, 0, vbCrLf & StrDup(Int(nACPS_X / 40), "　"))
-                                                WriteString(Addr, X, 0, StrDup(Int((nACPS_X Mod 40) / 20), " "))
+                                                WriteString(Addr, X, 0, vbCrLf & StrDup(nACPS_X \ 40, "　"))
+                                                WriteString(Addr, X, 0, StrDup((nACPS_X Mod 40) \ 20, " "))
                                             End If
                                             If bHTML And bふりがな出現 Then
                                                 WriteString(Addr, X, 0, HTML_FURIGANA_L, True)

@@ -96,7 +96,9 @@ Module modGaiji
 			.Name = "[外" & Format(nGaijiNameCount, "00") & "]"
 			.pic = GetGaijiPic(pattern)
 			Try
-				.pic.Save(GetAppPath() & "\Gaiji\" & .Hash & ".GIF", System.Drawing.Imaging.ImageFormat.Gif)
+				Using fs As FileStream = File.Create(GetAppPath() & "\Gaiji\" & .Hash & ".GIF")
+					.pic.Save(fs, System.Drawing.Imaging.ImageFormat.Gif)
+				End Using
 			Catch ex As Exception
 				MsgBox(ex.ToString, MsgBoxStyle.Critical)
 			End Try
@@ -226,7 +228,7 @@ Module modGaiji
 						.Text = aText(1)
 						file = GetAppPath() & "\Gaiji\" & .Hash & ".gif"
 						If IO.File.Exists(file) Then
-							Dim pic1 As New Bitmap(file)
+							Dim pic1 As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(file)))
 							Dim pic2 As New Bitmap(pic1.Width, pic1.Height)
 							Dim g As Graphics = Graphics.FromImage(pic2)
 							g.DrawImage(pic1, 0, 0, pic1.Width, pic1.Height)

@@ -66,7 +66,7 @@ Module modPID取得_vb
 
                         ' Mod 224 clears the three reserved high bits when they are all set. For
                         ' example, 0xE1,0x30 gives 304.
-                        Dim myPID As Integer = bt12 Mod 224 * 256 + bt13
+                        Dim myPID As Integer = (bt12 Mod 224) * 256 + bt13
                         Return CType(myPID, Integer)
                     End If
                     ii = ii + 3
@@ -170,7 +170,7 @@ Module modPID取得_vb
                     Else
                         bt1 = BA(ii + 2)
                         bt2 = BA(ii + 3)
-                        nPid = bt1 Mod 224 * 256 + bt2
+                        nPid = (bt1 Mod 224) * 256 + bt2
                         Return CType(nPid, Integer)
                     End If
                 Loop While ii < nBytes
@@ -205,7 +205,7 @@ Module modPID取得_vb
         Dim bt2 As Byte = BA(nSyncCol + 2)
         ' Mod 32 keeps the low 5 bits of byte 1, which are the high PID bits. For example,
         ' 0x41,0x30 gives 304.
-        Return bt1 Mod 32 * 256 + bt2
+        Return (bt1 Mod 32) * 256 + bt2
 
     End Function
 
