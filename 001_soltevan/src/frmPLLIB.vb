@@ -8,6 +8,8 @@ Partial Public Class frmPLLIB
 
     'この呼び出しは Windows フォーム デザイナで必要です。
     InitializeComponent()
+    ' PLAYLIST の無いストリームの行は録画日が空 (1900/01/01) になる
+    u番組初期値.録画日 = NULL_DATE
 
   End Sub
 
