@@ -82,8 +82,9 @@ Friend Module common
     Function FindExe(ByVal fileName As String) As String
         Const MAX_PATH As Integer = 255
         Dim buf As New StringBuilder(MAX_PATH)
-        ' FindExecutable returns a value above 32 on success; anything else is an error code.
-        If FindExecutable(fileName, Nothing, buf) > 32 Then
+        ' FindExecutable returns a value above 32 on success; anything else is an error code. The
+        ' directory is "" rather than Nothing, which Mono cannot hand to a Declare'd string.
+        If FindExecutable(fileName, "", buf) > 32 Then
             FindExe = buf.ToString()
         Else
             FindExe = ""

@@ -1,0 +1,29 @@
+Public Class RunToolTests
+    ' 外部ツール: 割り当てたツールをファイルで起動し、無ければ FindExecutable が返すこのマシンの opener で開く
+    <Fact>
+    Public Sub RunToolStartsToolOrOpener()
+        Dim d = TempDir()
+        Dim sNew = Path.Combine(d, "new file.txt")
+        Dim oProc As New Process
+        soltevan.common.RunTool("/usr/bin/touch", sNew, oProc)
+        oProc.WaitForExit()
+        Assert.True(File.Exists(sNew))
+
+        ' このテストの opener: 渡されたファイル名を書き残す
+        Dim sOpener = Path.Combine(d, "xdg-open")
+        File.WriteAllText(sOpener, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & d & "/opened""" & vbLf)
+        Process.Start("chmod", "+x """ & sOpener & """").WaitForExit()
+        Dim sPath = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", d & ":" & sPath)
+        Try
+            oProc = New Process
+            soltevan.common.RunTool("", sNew, oProc)
+            oProc.WaitForExit()
+            Assert.Equal(sOpener, oProc.StartInfo.FileName)
+            Assert.Equal(sNew, File.ReadAllText(Path.Combine(d, "opened")).Trim())
+            Assert.Equal("", soltevan.common.FindExe(Path.Combine(d, "missing.ts")))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", sPath)
+        End Try
+    End Sub
+End Class
