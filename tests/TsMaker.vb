@@ -42,3 +42,21 @@ Public Module TsMaker
     ' 「字幕テスト」(JIS 漢字集合)
     Public ReadOnly 字幕テスト As Byte() = {&H3B, &H7A, &H4B, &H6B, &H25, &H46, &H25, &H39, &H25, &H48}
 End Module
+
+' SIT (PID 0x1F) のパケット１つ: サービス記述子 (放送局)、短形式イベント記述子 (番組名)、パーシャルTSタイム記述子 (日時)
+Public Module SitMaker
+    Public Function SitPacket(ByVal s放送局 As String, ByVal s番組名 As String, ByVal d As Date, ByVal bcd As Byte()) As Byte()
+        Dim st = Arib(s放送局), nm = Arib(s番組名), mjd = (d - #11/17/1858#).Days
+        Dim desc As New List(Of Byte) From {&H48, CByte(3 + st.Length), 1, 0, CByte(st.Length)}
+        desc.AddRange(st)
+        desc.AddRange({&H4D, CByte(5 + nm.Length), &H6A, &H70, &H6E, CByte(nm.Length)})
+        desc.AddRange(nm)
+        desc.AddRange({0, &HC3, 9, 0, CByte(mjd >> 8), CByte(mjd And &HFF)})
+        desc.AddRange(bcd)
+        Dim sec As New List(Of Byte) From {0, &H7F, 0, 0, &HFF, &HFF, &HC1, 0, 0, &HF0, 0, 0, 1, &H80, CByte(desc.Count)}
+        sec.AddRange(desc)
+        sec.AddRange({0, 0, 0, 0})
+        sec(3) = CByte(sec.Count - 4)
+        Return Packet(&H1F, sec.ToArray(), 188)
+    End Function
+End Module
