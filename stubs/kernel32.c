@@ -95,6 +95,7 @@ unsigned int GetPrivateProfileString(const char *app, const char *key, const cha
     start = find_section(&ini, app, &end);
     if (start >= 0 && find_key(&ini, start + 1, end, key, &value) >= 0) src = value;
     len = (unsigned int)strlen(src);
+    if (len >= 2 && (src[0] == '"' || src[0] == '\'') && src[len - 1] == src[0]) { src++; len -= 2; }  /* quotes are dropped */
     if (len > size - 1) len = size - 1;
     memcpy(ret, src, len); ret[len] = 0;
     ini_free(&ini);

@@ -6,6 +6,12 @@ Public Module BdavMaker
         Public Stream As Byte()  ' STREAM のファイルの中身
     End Class
 
+    ' ＮＨＫ の番組 (2026/12/nDay 21:00:00 から 00:30:00、内容と詳細付き)。ストリームは省略すると 376 バイトの空
+    Public Function 番組(ByVal s番組名 As String, ByVal nDay As Byte, Optional ByVal stream As Byte() = Nothing) As Programme
+        Return New Programme With {.放送局 = "ＮＨＫ", .番組名 = s番組名, .番組内容 = "内容", .詳細情報 = "詳細",
+                                   .BCD = {&H20, &H26, &H12, nDay, &H21, 0, 0, 0, &H30, 0}, .Stream = If(stream, New Byte(375) {})}
+    End Function
+
     ' 全角の文字列を ARIB の漢字集合 (JIS) のバイトにする
     Public Function Arib(ByVal s As String) As Byte()
         Return Text.Encoding.GetEncoding(51932).GetBytes(s).Select(Function(b) CByte(b And &H7F)).ToArray()

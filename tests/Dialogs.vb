@@ -1,6 +1,6 @@
 ' テスト中に開くモーダルのダイアログ (MsgBox, InputBox) に順に答える。
 ' 答えはボタンの文字 ("Yes", "No", "Cancel", "OK", "保存") か、ダイアログを受け取って操作する Sub。
-' ボタンに無い文字は InputBox に入力して OK を押す。
+' ボタンに無い文字は InputBox やファイルダイアログに入力して OK (Open, Save) を押す。
 Public Class Dialogs
     Implements IDisposable
 
@@ -22,14 +22,24 @@ Public Class Dialogs
     Private Sub tmr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmr.Tick
         For Each f As Form In Application.OpenForms
             If Not f.Modal OrElse qAnswer.Count = 0 Then Continue For
-            Dim oAnswer = qAnswer.Dequeue()
-            If TypeOf oAnswer Is [Delegate] Then CType(oAnswer, [Delegate]).DynamicInvoke(f) : Exit For
+            Dim oAnswer = qAnswer.Peek()
+            If TypeOf oAnswer Is [Delegate] Then
+                qAnswer.Dequeue()
+                CType(oAnswer, [Delegate]).DynamicInvoke(f)
+                Exit For
+            End If
             Dim sAnswer As String = oAnswer
             Dim btn = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = sAnswer)
             If btn Is Nothing Then
-                f.Controls.OfType(Of TextBox)().First().Text = sAnswer
-                btn = f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK")
+                ' InputBox の入力欄か、ファイルダイアログのファイル名欄
+                Dim box As Control = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                If box Is Nothing Then box = f.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList)
+                ' ボタンがまだ並んでいなければ次の Tick で答える
+                If box Is Nothing Then Exit For
+                box.Text = sAnswer
+                btn = f.Controls.OfType(Of Button)().First(Function(b) {"OK", "Open", "Save"}.Contains(b.Text))
             End If
+            qAnswer.Dequeue()
             btn.PerformClick()
             Exit For
         Next
@@ -40,3 +50,22 @@ Public Class Dialogs
         tmr.Dispose()
     End Sub
 End Class
+
+' コントロールのイベントを、そのコントロールの On… メソッドから起こす (マウスやドロップの操作の代わり)
+Public Module Gui
+    Public Sub Raise(ByVal ctl As Control, ByVal sOn As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(sOn, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ctl, New Object() {e})
+    End Sub
+
+    Public Sub Drop(ByVal ctl As Control, ByVal ParamArray files As String())
+        Raise(ctl, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+    End Sub
+
+    ' このテストのプログラム: 渡された引数を sDir/<名前>.txt に書き残す。PATH に sDir を置けばその名前のコマンドになる
+    Public Function Recorder(ByVal sDir As String, ByVal sName As String) As String
+        Dim sFile = Path.Combine(sDir, sName)
+        File.WriteAllText(sFile, "#!/bin/sh" & vbLf & "echo ""$*"" >> """ & sFile & ".txt""" & vbLf)
+        Process.Start("chmod", "+x """ & sFile & """").WaitForExit()
+        Return sFile
+    End Function
+End Module

@@ -13,13 +13,8 @@ Public Class PLLibTests
         Return GetType(soltevan.frmPLLIB).GetMethod(sName, NonPublic).Invoke(frm, args)
     End Function
 
-    Private Function Programme(ByVal s番組名 As String, ByVal nDay As Byte, Optional ByVal stream As Byte() = Nothing) As Programme
-        Return New Programme With {.放送局 = "ＮＨＫ", .番組名 = s番組名, .番組内容 = "内容", .詳細情報 = "詳細",
-                                   .BCD = {&H20, &H26, &H12, nDay, &H21, 0, 0, 0, &H30, 0}, .Stream = If(stream, New Byte(375) {})}
-    End Function
-
     ' BDAV フォルダを作り、フォルダ検索で開いた PLLIB
-    Private Function OpenBdav(ByVal ParamArray p As Programme()) As soltevan.frmPLLIB
+    Private Function OpenBdav(ByVal ParamArray p As BdavMaker.Programme()) As soltevan.frmPLLIB
         Dim frm = OpenPLLib()
         CallPrivate(frm, "FindFolder", MakeBdav(TempDir(), p))
         Return frm
@@ -46,7 +41,7 @@ Public Class PLLibTests
     ' フォルダ検索: BDAV の PLAYLIST から番組を一覧にする
     <Fact>
     Public Sub FolderSearchListsProgrammes()
-        Dim frm = OpenBdav(Programme("ニュース", &H15), Programme("ドラマ", &H14))
+        Dim frm = OpenBdav(番組("ニュース", &H15), 番組("ドラマ", &H14))
         Assert.Equal(2, frm.DataTable1.Rows.Count)
         Dim row = frm.DataTable1.Select("番組名 = 'ニュース'")(0)
         Assert.Equal("ＮＨＫ", row("放送局"))
@@ -95,7 +90,7 @@ Public Class PLLibTests
     ' 閉じるときの保存確認: キャンセルは閉じず、いいえは保存せず閉じ、はいは開いているライブラリへ保存する
     <Fact>
     Public Sub ClosingAsksToSave()
-        Dim frm = OpenBdav(Programme("ニュース", &H15), Programme("ドラマ", &H14))
+        Dim frm = OpenBdav(番組("ニュース", &H15), 番組("ドラマ", &H14))
         Dim sLib = Path.Combine(TempDir(), "lib.pllb")
         soltevan.modFile.SaveCsvFile(frm.dgrPLLIB, sLib)
         frm.b編集 = False
@@ -119,7 +114,7 @@ Public Class PLLibTests
     ' 選択・検索・フィルタ: 全選択と反転、次を検索、セルの選択文字列で絞り込みと解除
     <Fact>
     Public Sub SelectFindAndFilter()
-        Dim frm = OpenBdav(Programme("ニュース", &H15), Programme("ドラマ", &H14), Programme("ニュース２", &H13))
+        Dim frm = OpenBdav(番組("ニュース", &H15), 番組("ドラマ", &H14), 番組("ニュース２", &H13))
         frm.btnAllSelect.PerformClick()
         Assert.True(frm.dgrPLLIB.IsSelected(2))
         frm.MenuItemSelectChange.PerformClick()
@@ -147,7 +142,7 @@ Public Class PLLibTests
     <Fact>
     Public Sub StreamAndPlayListInfoIntoRows()
         Dim sit = SitPacket("ＢＳ", "映画", #12/16/2026#, {&H22, 0, 0, 1, 0, 0})
-        Dim frm = OpenBdav(Programme("ニュース", &H15, sit))
+        Dim frm = OpenBdav(番組("ニュース", &H15, sit))
         For i = 0 To 5 : soltevan.modPLLib.bStreamInfo(i) = True : Next
         frm.dgrPLLIB.CurrentRowIndex = 0
         frm.MenuItemStreamInfo.PerformClick()
@@ -165,7 +160,7 @@ Public Class PLLibTests
     ' ファイル名変更: 現在行のファイルを入力した名前に、一括変更では番組名を付けた名前に変える
     <Fact>
     Public Sub RenameFromProgrammeDetails()
-        Dim frm = OpenBdav(Programme("ニュース", &H15))
+        Dim frm = OpenBdav(番組("ニュース", &H15))
         Dim sStream As String = frm.DataTable1.Rows(0)("STREAM")
         Dim sDir = Path.GetDirectoryName(sStream.Replace("\", "/"))
         Dim sNew = Path.Combine(sDir, "rec.m2ts")
@@ -191,12 +186,11 @@ Public Class PLLibTests
     ' 再生・プログラム選択・エクスプローラ: 現在行のファイルをこのマシンの opener / RUNDLL32.EXE / explorer に渡す
     <Fact>
     Public Sub OpenOpenWithAndExplorer()
-        Dim frm = OpenBdav(Programme("ニュース", &H15))
+        Dim frm = OpenBdav(番組("ニュース", &H15))
         Dim sStream As String = frm.DataTable1.Rows(0)("STREAM")
         Dim d = TempDir()
         For Each sProgram In {"xdg-open", "RUNDLL32.EXE", "explorer"}
-            File.WriteAllText(Path.Combine(d, sProgram), "#!/bin/sh" & vbLf & "echo ""$*"" > """ & d & "/" & sProgram & ".txt""" & vbLf)
-            Process.Start("chmod", "+x """ & Path.Combine(d, sProgram) & """").WaitForExit()
+            Recorder(d, sProgram)
         Next
         Dim sPath = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", d & ":" & sPath)
@@ -237,6 +231,7 @@ Public Class PLLibTests
             Assert.Equal(0, dlg.Left)
         End Using
         Assert.True(soltevan.modPLLib.bAutoStreamInfo)
+        soltevan.modPLLib.bAutoStreamInfo = False
 
         Using dlg As New Dialogs(Sub(f As soltevan.frmARIBGaiji)
                                      f.dsGaiji.Tables(0).Rows(1)(1) = "①"
@@ -253,17 +248,16 @@ Public Class PLLibTests
     ' ドラッグ＆ドロップで .rpls の番組を追加し、ステータスバーのホイールと戻る/進むボタンで行を移る
     <Fact>
     Public Sub DropFilesAndMoveRowsWithWheel()
-        Dim d = MakeBdav(TempDir(), Programme("ニュース", &H15), Programme("ドラマ", &H14))
+        Dim d = MakeBdav(TempDir(), 番組("ニュース", &H15), 番組("ドラマ", &H14))
         Dim frm = OpenPLLib()
         Dim files = Directory.GetFiles(Path.Combine(d, "PLAYLIST"))
-        Dim onDrop = GetType(Control).GetMethod("OnDragDrop", NonPublic)
-        onDrop.Invoke(frm, New Object() {New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Drop(frm, files)
         Assert.Equal(2, frm.DataTable1.Rows.Count)
 
         frm.dgrPLLIB.CurrentRowIndex = 0
-        GetType(Control).GetMethod("OnMouseWheel", NonPublic).Invoke(frm.StatusBar1, New Object() {New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120)})
+        Raise(frm.StatusBar1, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120))
         Assert.Equal(1, frm.dgrPLLIB.CurrentRowIndex)
-        GetType(Control).GetMethod("OnMouseDown", NonPublic).Invoke(frm.StatusBar1, New Object() {New MouseEventArgs(MouseButtons.XButton1, 1, 0, 0, 0)})
+        Raise(frm.StatusBar1, "OnMouseDown", New MouseEventArgs(MouseButtons.XButton1, 1, 0, 0, 0))
         Assert.Equal(0, frm.dgrPLLIB.CurrentRowIndex)
         frm.b編集 = False
         frm.Close()

@@ -10,9 +10,7 @@ Public Class RunToolTests
         Assert.True(File.Exists(sNew))
 
         ' このテストの opener: 渡されたファイル名を書き残す
-        Dim sOpener = Path.Combine(d, "xdg-open")
-        File.WriteAllText(sOpener, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & d & "/opened""" & vbLf)
-        Process.Start("chmod", "+x """ & sOpener & """").WaitForExit()
+        Dim sOpener = Recorder(d, "xdg-open")
         Dim sPath = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", d & ":" & sPath)
         Try
@@ -20,7 +18,7 @@ Public Class RunToolTests
             soltevan.common.RunTool("", sNew, oProc)
             oProc.WaitForExit()
             Assert.Equal(sOpener, oProc.StartInfo.FileName)
-            Assert.Equal(sNew, File.ReadAllText(Path.Combine(d, "opened")).Trim())
+            Assert.Equal(sNew, File.ReadAllText(sOpener & ".txt").Trim())
             Assert.Equal("", soltevan.common.FindExe(Path.Combine(d, "missing.ts")))
         Finally
             Environment.SetEnvironmentVariable("PATH", sPath)

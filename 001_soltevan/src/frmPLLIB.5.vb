@@ -21,6 +21,9 @@ Partial Public Class frmPLLIB
 
     Private Sub frmPLLIB_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim r As Integer
+        ' A child window that was never shown has not loaded its settings, and .NET closes it
+        ' without this event; Mono raises it, so it ends here.
+        If oIni Is Nothing Then Exit Sub
         Try
             ' The binding count is the number of rows in the current filtered view. If a filter
             ' leaves it empty, the save prompt is skipped even when b編集 is set.

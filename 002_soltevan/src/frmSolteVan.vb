@@ -1356,8 +1356,8 @@ process_error:
     End Sub
 
     Private Sub btnPLLIB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPLLIB.Click
-        Dim sIn As String = TextBox1.Text
-        Dim sPL As String = TextBox5.Text
+        sIn = TextBox1.Text
+        sPL = TextBox5.Text
 
         frmPLLIB.b子画面 = True
         ' b番組情報選択 starts False on every open, so hiding the window without choosing a row fills
@@ -1411,8 +1411,8 @@ process_error:
                     ' Names are derived only when the row stores none of the three output paths,
                     ' and only from whichever source path changed.
                     If bPrg = False Then
-                        ' sIn and sPL here are the class fields, not the locals of btnPLLIB_Click
-                        ' or btn抽出_Click.
+                        ' sIn and sPL are the class fields, set by btnPLLIB_Click (not the
+                        ' locals of btn抽出_Click).
                         If sIn <> TextBox1.Text Then
                             SetOutFiles(TextBox1.Text, True)
                         Else
