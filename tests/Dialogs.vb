@@ -6,6 +6,7 @@ Public Class Dialogs
 
     Private ReadOnly qAnswer As Queue(Of Object)
     Private WithEvents tmr As New Timer With {.Interval = 100}
+    Private dtWait As Date
 
     Public Sub New(ByVal ParamArray answers As Object())
         qAnswer = New Queue(Of Object)(answers)
@@ -34,12 +35,17 @@ Public Class Dialogs
                 ' InputBox の入力欄か、ファイルダイアログのファイル名欄
                 Dim box As Control = f.Controls.OfType(Of TextBox)().FirstOrDefault()
                 If box Is Nothing Then box = f.Controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList)
-                ' ボタンがまだ並んでいなければ次の Tick で答える
-                If box Is Nothing Then Exit For
+                ' ボタンがまだ並んでいなければ次の Tick で答える。5 秒たっても答えられないダイアログは閉じる (Left が残る)
+                If box Is Nothing Then
+                    If dtWait = Nothing Then dtWait = Now
+                    If Now > dtWait.AddSeconds(5) Then f.Close() : dtWait = Nothing
+                    Exit For
+                End If
                 box.Text = sAnswer
                 btn = f.Controls.OfType(Of Button)().First(Function(b) {"OK", "Open", "Save"}.Contains(b.Text))
             End If
             qAnswer.Dequeue()
+            dtWait = Nothing
             btn.PerformClick()
             Exit For
         Next

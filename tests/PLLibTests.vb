@@ -58,9 +58,9 @@ Public Class PLLibTests
         frm.Close()
     End Sub
 
-    ' ライブラリ: 抽出結果の行を追加し、選択行を削除し、保存した CSV を開き直す
+    ' ライブラリ: 抽出結果の行を追加・削除して名前を付けて保存し、開き直す。追加で開いた同じ行はマージ方法に従う
     <Fact>
-    Public Sub AddDeleteSaveAndReopenLibrary()
+    Public Sub LibrarySaveOpenAndMerge()
         Dim d = TempDir()
         Dim frm = OpenPLLib()
         For Each s In {"a", "b"}
@@ -75,15 +75,35 @@ Public Class PLLibTests
         Assert.Equal(Path.Combine(d, "b.m2ts"), frm.DataTable1.DefaultView(0)(7))
 
         Dim sLib = Path.Combine(d, "lib.pllb")
-        soltevan.modFile.SaveCsvFile(frm.dgrPLLIB, sLib)
-        frm.b編集 = False
+        Using dlg As New Dialogs(sLib)
+            frm.MenuItemSaveName.PerformClick()
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.False(frm.b編集)
         frm.Close()
 
         frm = OpenPLLib()
-        CallPrivate(frm, "OpenFile", New String() {sLib}, False)
+        Using dlg As New Dialogs(sLib)
+            frm.MenuItemListOpen.PerformClick()
+            Assert.Equal(0, dlg.Left)
+        End Using
         Assert.Equal(1, frm.DataTable1.Rows.Count)
         Assert.Equal(Path.Combine(d, "b.txt"), frm.DataTable1.Rows(0)(9))
         Assert.Contains("lib.pllb", frm.Text)
+
+        ' 追加で開く: 新情報を残すなら同じ行は置き換わり、新旧情報を残すなら両方残る (その前の保存確認には「いいえ」)
+        Using dlg As New Dialogs(sLib)
+            frm.MenuItemListOpenAdd.PerformClick()
+        End Using
+        Assert.Equal(1, frm.DataTable1.DefaultView.Count)
+        soltevan.modPLLib.uマージ方法 = soltevan.modPLLib.マージ方法.新旧情報を残す
+        Using dlg As New Dialogs("No", sLib)
+            frm.MenuItemListOpenAdd.PerformClick()
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.Equal(2, frm.DataTable1.DefaultView.Count)
+        soltevan.modPLLib.uマージ方法 = soltevan.modPLLib.マージ方法.新情報を残す
+        frm.b編集 = False
         frm.Close()
     End Sub
 
