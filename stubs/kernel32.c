@@ -2,7 +2,8 @@
  * GetPrivateProfileSection, WritePrivateProfileString), which cIni calls and this machine lacks.
  * Built by the build as libkernel32.so beside each program; Mono reaches it through the dllmap in
  * the program's .exe.config. INI files are UTF-8; strings arrive as UTF-8; the program's
- * backslashes in file names become slashes. Sections and keys match without regard to case. */
+ * backslashes in file names become slashes. Sections and keys match without regard to case, and a
+ * value in quotes is read without them, as Windows does. */
 #include <iconv.h>
 #include <stdio.h>
 #include <stdlib.h>

@@ -282,4 +282,28 @@ Public Class PLLibTests
         frm.b編集 = False
         frm.Close()
     End Sub
+
+    ' 表示: 番組情報画面に現在行の番組情報が出る。列メニューで隠した列は次に開いても隠れている
+    <Fact>
+    Public Sub InfoWindowAndColumnView()
+        Dim frm = OpenBdav(番組("ニュース", &H15))
+        frm.dgrPLLIB.CurrentRowIndex = 0
+        frm.MenuItemInfo.PerformClick()
+        Dim info = soltevan.frm番組情報.Instance
+        Assert.True(info.Visible)
+        Assert.Contains("ニュース", info.txt番組情報.Text)
+        Assert.Contains("内容", info.txt番組情報.Text)
+        frm.MenuItemInfo.PerformClick()
+        Assert.False(info.Visible)
+
+        frm.mniCol02.PerformClick()
+        Assert.Equal(0, frm.dgrPLLIB.TableStyles(0).GridColumnStyles(2).Width)
+        frm.b編集 = False
+        frm.Close()
+        frm = OpenPLLib()
+        Assert.Equal(0, frm.dgrPLLIB.TableStyles(0).GridColumnStyles(2).Width)
+        frm.mniCol02.PerformClick()
+        Assert.NotEqual(0, frm.dgrPLLIB.TableStyles(0).GridColumnStyles(2).Width)
+        frm.Close()
+    End Sub
 End Class

@@ -140,7 +140,7 @@ Public Class SolteVanTests
         End Try
     End Sub
 
-    ' 外部ツール: 新規登録したツールがボタンに付き、抽出後に字幕とログをそれで開く。選択・指定なしも効き、soltevan.ini に残る
+    ' 外部ツール: 新規登録したツールがボタンに付き、抽出後に字幕とログをそれで開く。選択・パス変更・指定なしも効き、soltevan.ini に残る
     <Fact>
     Public Sub ToolsAreRegisteredUsedAndKept()
         Dim d = TempDir()
@@ -156,6 +156,13 @@ Public Class SolteVanTests
         Assert.Equal({"ビューア", sTool}, {frm.btnTool3.Text, frm.btnTool3.Tag})
         ClickToolMenu(frm, frm.btnToolLog, "ビューア")
         Assert.Equal(sTool, frm.btnToolLog.Tag)
+        ' パス変更は同じツールの付いたボタン全てに効く
+        Dim sTool2 = Recorder(d, "viewer2")
+        Using dlg As New Dialogs(sTool2)
+            ClickToolMenu(frm, frm.btnTool3, "パス変更")
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.Equal({sTool2, sTool2}, {frm.btnTool3.Tag, frm.btnToolLog.Tag})
 
         frm.TextBox1.Text = sIn : frm.TextBox2.Text = Path.Combine(d, "mid.ts") : frm.TextBox3.Text = sOut : frm.TextBox4.Text = sLog
         frm.RadioButton3.Checked = True
@@ -170,17 +177,17 @@ Public Class SolteVanTests
             soltevan.mod字幕抽出.bログファイル自動オープン = False
         End Try
         Dim t = Now.AddSeconds(10)
-        While (Not File.Exists(sTool & ".txt") OrElse File.ReadAllLines(sTool & ".txt").Length < 2) AndAlso Now < t
+        While (Not File.Exists(sTool2 & ".txt") OrElse File.ReadAllLines(sTool2 & ".txt").Length < 2) AndAlso Now < t
             Threading.Thread.Sleep(100)
         End While
-        Assert.Equal({sLog, sOut}, File.ReadAllLines(sTool & ".txt").OrderBy(Function(s) s.EndsWith(".txt")).ToArray())
+        Assert.Equal({sLog, sOut}, File.ReadAllLines(sTool2 & ".txt").OrderBy(Function(s) s.EndsWith(".txt")).ToArray())
 
         ClickToolMenu(frm, frm.btnToolLog, "(指定なし)")
         Assert.Equal({"", ""}, {frm.btnToolLog.Text, frm.btnToolLog.Tag})
         CloseMain(frm)
 
         frm = OpenNewMain()
-        Assert.Equal({"ビューア", sTool}, {frm.btnTool3.Text, frm.btnTool3.Tag})
+        Assert.Equal({"ビューア", sTool2}, {frm.btnTool3.Text, frm.btnTool3.Tag})
         Assert.Equal("", frm.btnToolLog.Text)
         CloseMain(frm)
     End Sub
