@@ -96,6 +96,13 @@ Public Class SolteVanTests
         Assert.Equal("字" & g.Name & "幕", File.ReadAllText(sOut, Text.Encoding.GetEncoding(932)).Trim())
         Assert.StartsWith("[外", g.Name)
         Assert.True(File.Exists(Path.Combine(soltevan.common.GetAppPath(), "Gaiji", g.Hash & ".GIF")))
+        ' 外字表を保存し、次の起動と同じく読み込み直しても、外字は絵を持つ
+        soltevan.modGaiji.SaveGaiji()
+        soltevan.modGaiji.nGaijiCount = 0
+        soltevan.modGaiji.LoadGaiji()
+        Dim sHash = g.Hash
+        g = Array.Find(soltevan.modGaiji.oGaiji, Function(x) x IsNot Nothing AndAlso x.Hash = sHash)
+        Assert.Equal(New Drawing.Size(4, 2), g.pic.Size)
     End Sub
 
     ' 空の中間ファイルは字幕抽出で断られ、削除を選べば消える

@@ -226,7 +226,7 @@ Module modGaiji
 					With oGaiji(nGaijiCount)
 						.Hash = aText(0)
 						.Text = aText(1)
-						file = GetAppPath() & "\Gaiji\" & .Hash & ".gif"
+						file = GetAppPath() & "\Gaiji\" & .Hash & ".GIF"
 						If IO.File.Exists(file) Then
 							Dim pic1 As New Bitmap(New MemoryStream(IO.File.ReadAllBytes(file)))
 							Dim pic2 As New Bitmap(pic1.Width, pic1.Height)
