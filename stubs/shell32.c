@@ -1,5 +1,5 @@
 /* Stand-in for shell32.dll's FindExecutable, which common.FindExe calls and this machine lacks.
- * It answers with this machine's own opener for a file (xdg-open, from Debian's xdg-utils) and
+ * It answers with the opener on PATH (stubs/opener, which hands the file to Debian's xdg-open) and
  * with Windows' codes where there is none: 2 for a missing file, 31 for no association. Built by
  * the build as libshell32.so beside each program; mapped by the dllmap in the .exe.config. */
 #include <stdlib.h>
@@ -20,8 +20,8 @@ int FindExecutable(const char *file, const char *dir, char *result) {
     dirs = strdup(env ? env : "/usr/bin:/bin");
     for (p = strtok(dirs, ":"); p; p = strtok(NULL, ":")) {
         char exe[4096];
-        if (strlen(p) + 10 >= sizeof exe) continue;
-        strcpy(exe, p); strcat(exe, "/xdg-open");
+        if (strlen(p) + 8 >= sizeof exe) continue;
+        strcpy(exe, p); strcat(exe, "/opener");
         if (access(exe, X_OK) == 0) { strcpy(result, exe); free(dirs); return 42; }
     }
     free(dirs);

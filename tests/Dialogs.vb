@@ -67,6 +67,9 @@ Public Module Gui
         Raise(ctl, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
     End Sub
 
+    ' README の起動と同じく PATH に置く stubs/ (opener)
+    Public ReadOnly StubsDir As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "stubs"))
+
     ' このテストのプログラム: 渡された引数を sDir/<名前>.txt に書き残す。PATH に sDir を置けばその名前のコマンドになる
     Public Function Recorder(ByVal sDir As String, ByVal sName As String) As String
         Dim sFile = Path.Combine(sDir, sName)

@@ -203,7 +203,8 @@ Public Class PLLibTests
         frm.Close()
     End Sub
 
-    ' 再生・プログラム選択・エクスプローラ: 現在行のファイルをこのマシンの opener / RUNDLL32.EXE / explorer に渡す
+    ' 再生・プログラム選択・エクスプローラ: 現在行のファイルを opener / RUNDLL32.EXE / explorer に渡す
+    ' (フォルダ検索の行の STREAM は Windows の区切り \ で組まれ、opener がこのマシンのパスにして xdg-open に渡す)
     <Fact>
     Public Sub OpenOpenWithAndExplorer()
         Dim frm = OpenBdav(番組("ニュース", &H15))
@@ -213,15 +214,17 @@ Public Class PLLibTests
             Recorder(d, sProgram)
         Next
         Dim sPath = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", d & ":" & sPath)
+        Environment.SetEnvironmentVariable("PATH", d & ":" & StubsDir & ":" & sPath)
         Try
             frm.dgrPLLIB.CurrentRowIndex = 0
             ' ウィンドウの最小化と復帰 (Process1_Exited) は、ウィンドウマネージャの無い Xvfb では見えない
             frm.btnOpen.PerformClick()
-            Assert.Equal(Path.Combine(d, "xdg-open"), frm.Process1.StartInfo.FileName)
+            Assert.Equal(Path.Combine(StubsDir, "opener"), frm.Process1.StartInfo.FileName)
             Assert.True(frm.Process1.EnableRaisingEvents)
             frm.Process1.WaitForExit()
-            Assert.Equal(sStream, File.ReadAllText(Path.Combine(d, "xdg-open.txt")).Trim())
+            Dim sOpened = File.ReadAllText(Path.Combine(d, "xdg-open.txt")).Trim()
+            Assert.Equal(sStream.Replace("\", "/"), sOpened)
+            Assert.True(File.Exists(sOpened))
 
             frm.btnPgm.PerformClick()
             frm.btnExp.PerformClick()

@@ -46,7 +46,7 @@ Friend Module common
 
     Public uInfoBdav() As info_bdav
 
-    Declare Function FindExecutable Lib "shell32.dll" Alias "FindExecutable" (ByVal lpFile As String, ByVal lpDirectory As String, ByVal lpResult As System.Text.StringBuilder) As Integer
+    Declare Function FindExecutable Lib "shell32.dll" Alias "FindExecutable" (<MarshalAs(UnmanagedType.LPTStr)> ByVal lpFile As String, ByVal lpDirectory As String, ByVal lpResult As System.Text.StringBuilder) As Integer
 
     ''' <summary>
     ''' sFile is wrapped in quotes so a path with spaces stays one argument. An empty sTool means
