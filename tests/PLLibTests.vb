@@ -38,11 +38,16 @@ Public Class PLLibTests
         Assert.Contains("編集モード=0", File.ReadAllText(sIni))
     End Sub
 
-    ' フォルダ検索: BDAV の PLAYLIST から番組を一覧にする
+    ' フォルダ検索: BDAV の PLAYLIST から番組を一覧にする。番組の無いフォルダの検索のあとでも現在行は動く
     <Fact>
     Public Sub FolderSearchListsProgrammes()
-        Dim frm = OpenBdav(番組("ニュース", &H15), 番組("ドラマ", &H14))
+        Dim frm = OpenPLLib()
+        CallPrivate(frm, "FindFolder", TempDir())
+        Assert.Equal(0, frm.DataTable1.Rows.Count)
+        CallPrivate(frm, "FindFolder", MakeBdav(TempDir(), 番組("ニュース", &H15), 番組("ドラマ", &H14)))
         Assert.Equal(2, frm.DataTable1.Rows.Count)
+        frm.dgrPLLIB.CurrentRowIndex = 1
+        Assert.Equal(1, frm.dgrPLLIB.CurrentRowIndex)
         Dim row = frm.DataTable1.Select("番組名 = 'ニュース'")(0)
         Assert.Equal("ＮＨＫ", row("放送局"))
         Assert.Equal(#12/15/2026#, row("録画日"))
@@ -59,20 +64,22 @@ Public Class PLLibTests
     End Sub
 
     ' ライブラリ: 抽出結果の行を追加・削除して名前を付けて保存し、開き直す。追加で開いた同じ行はマージ方法に従う
+    ' (現在行でもある最後の行を削除すると現在行は新しい最後の行になり、そのあとでライブラリを開いても現在行は動く)
     <Fact>
     Public Sub LibrarySaveOpenAndMerge()
         Dim d = TempDir()
         Dim frm = OpenPLLib()
-        For Each s In {"a", "b"}
+        For Each s In {"a", "b", "c"}
             File.WriteAllBytes(Path.Combine(d, s & ".m2ts"), New Byte(187) {})
             frm.AddPlayList(Path.Combine(d, s & ".m2ts"), "", Path.Combine(d, s & ".ts"), Path.Combine(d, s & ".txt"), "")
         Next
-        Assert.Equal(2, frm.DataTable1.Rows.Count)
-        frm.dgrPLLIB.CurrentRowIndex = 0
-        frm.dgrPLLIB.Select(0)
+        Assert.Equal(3, frm.DataTable1.Rows.Count)
+        frm.dgrPLLIB.CurrentRowIndex = 2
+        frm.dgrPLLIB.Select(2)
         frm.btnDelete.PerformClick()
-        Assert.Equal(1, frm.DataTable1.DefaultView.Count)
-        Assert.Equal(Path.Combine(d, "b.m2ts"), frm.DataTable1.DefaultView(0)(7))
+        Assert.Equal(2, frm.DataTable1.DefaultView.Count)
+        Assert.Equal(Path.Combine(d, "b.m2ts"), frm.DataTable1.DefaultView(1)(7))
+        Assert.Equal(1, frm.dgrPLLIB.CurrentRowIndex)
 
         Dim sLib = Path.Combine(d, "lib.pllb")
         Using dlg As New Dialogs(sLib)
@@ -80,6 +87,11 @@ Public Class PLLibTests
             Assert.Equal(0, dlg.Left)
         End Using
         Assert.False(frm.b編集)
+        Using dlg As New Dialogs(sLib)
+            frm.MenuItemListOpen.PerformClick()
+        End Using
+        frm.dgrPLLIB.CurrentRowIndex = 1
+        Assert.Equal(1, frm.dgrPLLIB.CurrentRowIndex)
         frm.Close()
 
         frm = OpenPLLib()
@@ -87,21 +99,21 @@ Public Class PLLibTests
             frm.MenuItemListOpen.PerformClick()
             Assert.Equal(0, dlg.Left)
         End Using
-        Assert.Equal(1, frm.DataTable1.Rows.Count)
-        Assert.Equal(Path.Combine(d, "b.txt"), frm.DataTable1.Rows(0)(9))
+        Assert.Equal(2, frm.DataTable1.Rows.Count)
+        Assert.Equal(Path.Combine(d, "b.txt"), frm.DataTable1.Rows(1)(9))
         Assert.Contains("lib.pllb", frm.Text)
 
         ' 追加で開く: 新情報を残すなら同じ行は置き換わり、新旧情報を残すなら両方残る (その前の保存確認には「いいえ」)
         Using dlg As New Dialogs(sLib)
             frm.MenuItemListOpenAdd.PerformClick()
         End Using
-        Assert.Equal(1, frm.DataTable1.DefaultView.Count)
+        Assert.Equal(2, frm.DataTable1.DefaultView.Count)
         soltevan.modPLLib.uマージ方法 = soltevan.modPLLib.マージ方法.新旧情報を残す
         Using dlg As New Dialogs("No", sLib)
             frm.MenuItemListOpenAdd.PerformClick()
             Assert.Equal(0, dlg.Left)
         End Using
-        Assert.Equal(2, frm.DataTable1.DefaultView.Count)
+        Assert.Equal(4, frm.DataTable1.DefaultView.Count)
         soltevan.modPLLib.uマージ方法 = soltevan.modPLLib.マージ方法.新情報を残す
         frm.b編集 = False
         frm.Close()
@@ -286,7 +298,8 @@ Public Class PLLibTests
         frm.Close()
     End Sub
 
-    ' 表示: 番組情報画面に現在行の番組情報が出る。列メニューで隠した列は次に開いても隠れている
+    ' 表示: 番組情報画面に現在行の番組情報が出て、開き直しても再起動しても閉じたときの大きさで開く。
+    ' 列メニューで隠した列は次に開いても隠れている
     <Fact>
     Public Sub InfoWindowAndColumnView()
         Dim frm = OpenBdav(番組("ニュース", &H15))
@@ -298,12 +311,19 @@ Public Class PLLibTests
         Assert.Contains("内容", info.txt番組情報.Text)
         frm.MenuItemInfo.PerformClick()
         Assert.False(info.Visible)
+        Dim closedSize = info.Size
+        frm.MenuItemInfo.PerformClick()
+        Assert.Equal(closedSize, soltevan.frm番組情報.Instance.Size)
+        frm.MenuItemInfo.PerformClick()
 
         frm.mniCol02.PerformClick()
         Assert.Equal(0, frm.dgrPLLIB.TableStyles(0).GridColumnStyles(2).Width)
         frm.b編集 = False
         frm.Close()
         frm = OpenPLLib()
+        frm.MenuItemInfo.PerformClick()
+        Assert.Equal(closedSize, soltevan.frm番組情報.Instance.Size)
+        frm.MenuItemInfo.PerformClick()
         Assert.Equal(0, frm.dgrPLLIB.TableStyles(0).GridColumnStyles(2).Width)
         frm.mniCol02.PerformClick()
         Assert.NotEqual(0, frm.dgrPLLIB.TableStyles(0).GridColumnStyles(2).Width)

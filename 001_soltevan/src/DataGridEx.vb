@@ -78,6 +78,23 @@ Public Class DataGridEx
     End Property
 
     ' *******************************************************************************
+    '　機能：　現在セルを一覧に合わせ直す (Mono の DataGrid は、現在行でもある最後の行が削除されると
+    '　　　　　現在セルを一覧の外に残し、空の一覧に行が入るときなどに現在セルの設定が例外で中断すると、
+    '　　　　　以後の設定をすべて無視する)
+    ' *******************************************************************************
+    Public Sub ResetCurrentCell()
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim f As Reflection.FieldInfo = GetType(DataGrid).GetField("setting_current_cell", flags)
+        If f Is Nothing Then Exit Sub
+        f.SetValue(Me, False)
+        Dim n As Integer = Me.BindingContext(Me.DataSource, Me.DataMember).Count
+        If n > 0 AndAlso MyBase.CurrentRowIndex >= n Then
+            GetType(DataGrid).GetField("current_cell", flags).SetValue(Me, New DataGridCell(n - 1, MyBase.CurrentCell.ColumnNumber))
+            Me.BindingContext(Me.DataSource, Me.DataMember).Position = n - 1
+        End If
+    End Sub
+
+    ' *******************************************************************************
     '　機能：　描画処理
     ' *******************************************************************************
     Protected Overloads Overrides Sub OnPaint( _

@@ -313,6 +313,7 @@ Partial Public Class frmPLLIB
         For i = rowCount - 1 To 0 Step -1
             If bAry(i) Then DataTable1.DefaultView(i).Delete()
         Next
+        dgrPLLIB.ResetCurrentCell()
         ShowCurrentRowData()
         dgrPLLIB.Focus()
 

@@ -410,6 +410,9 @@ END_SUB:
 
     Private Sub DataTable1_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles DataTable1.RowChanged
         b編集 = True
+        ' A row added to an empty or shortened list can break off the grid's current-cell change
+        ' under Mono; the grid then takes the next ones again.
+        If e.Action = DataRowAction.Add Then Me.dgrPLLIB.ResetCurrentCell()
         If Me.dgrPLLIB.Enabled = False Then
             Me.dgrPLLIB.Enabled = True
             Me.dgrPLLIB.Focus()

@@ -42,7 +42,6 @@ Partial Class frm番組情報
         'frm番組情報
         '
         Me.AllowDrop = True
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
         Me.ClientSize = New System.Drawing.Size(384, 114)
         Me.Controls.Add(Me.txt番組情報)
         Me.Name = "frm番組情報"
