@@ -104,11 +104,12 @@ unsigned int GetPrivateProfileString(const char *app, const char *key, const cha
 }
 
 /* Fills ret with the section's "key=value" entries as UTF-16LE, each ending in a null, and one
- * more null at the end; returns the count of characters, the final null left out. */
+ * more null at the end, within size characters (as on Windows, not bytes); returns the count of
+ * characters, the final null left out. */
 unsigned int GetPrivateProfileSection(const char *app, char *ret, unsigned int size, const char *file) {
     ini_t ini;
     int i, end, start;
-    size_t left = size - 2;
+    size_t left = (size_t)size * 2 - 2;
     char *out = ret;
     iconv_t cd = iconv_open("UTF-16LE", "UTF-8");
     ini_load(&ini, file);

@@ -1,7 +1,8 @@
 /* Stand-in for shell32.dll's FindExecutable, which common.FindExe calls and this machine lacks.
  * It answers with the opener on PATH (stubs/opener, which hands the file to Debian's xdg-open) and
- * with Windows' codes where there is none: 2 for a missing file, 31 for no association. Built by
- * the build as libshell32.so beside each program; mapped by the dllmap in the .exe.config. */
+ * with Windows' codes where there is none: 2 for a missing file (a name in quotes is none), 31 for
+ * no association. Built by the build as libshell32.so beside each program; mapped by the dllmap in
+ * the .exe.config. */
 #include <stdlib.h>
 #include <string.h>
 #include <unistd.h>
@@ -11,7 +12,6 @@ int FindExecutable(const char *file, const char *dir, char *result) {
     size_t n = strlen(file);
     (void)dir;
     result[0] = 0;
-    if (n >= 2 && file[0] == '"' && file[n - 1] == '"') { file++; n -= 2; }   /* "C:\a b.ts" */
     if (n >= sizeof path) return 2;
     memcpy(path, file, n); path[n] = 0;
     for (c = path; *c; c++) if (*c == '\\') *c = '/';

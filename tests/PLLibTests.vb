@@ -13,6 +13,15 @@ Public Class PLLibTests
         Return GetType(soltevan.frmPLLIB).GetMethod(sName, NonPublic).Invoke(frm, args)
     End Function
 
+    ' 選択フィルタ: 1 行目の番組名のセルで sKey を選んで絞り込む
+    Private Sub FilterBy(ByVal frm As soltevan.frmPLLIB, ByVal sKey As String)
+        frm.dgrPLLIB.CurrentCell = New DataGridCell(0, 1)
+        Dim txt = CType(frm.dgrPLLIB.TableStyles(0).GridColumnStyles(1), DataGridTextBoxColumn).TextBox
+        txt.Text = sKey
+        txt.SelectAll()
+        frm.btnFilter.PerformClick()
+    End Sub
+
     ' BDAV フォルダを作り、フォルダ検索で開いた PLLIB
     Private Function OpenBdav(ByVal ParamArray p As BdavMaker.Programme()) As soltevan.frmPLLIB
         Dim frm = OpenPLLib()
@@ -57,6 +66,9 @@ Public Class PLLibTests
         Assert.EndsWith("00001.m2ts", row("STREAM").Replace("\", "/"))
         Assert.True(File.Exists(row("STREAM")))
         Assert.EndsWith("PLAYLIST/00001.rpls", row("PLAYLIST").Replace("\", "/"))
+        ' 読み終えた PLAYLIST は閉じてあり、ほかのプログラムが書ける
+        Using fs As New FileStream(row("PLAYLIST"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+        End Using
         Assert.Equal("内容", row("番組内容"))
         Assert.Equal("詳細", row("詳細情報"))
         frm.b編集 = False
@@ -143,6 +155,57 @@ Public Class PLLibTests
         Next
     End Sub
 
+    ' 編集は残る: 絞り込みで見える行が無くても、終了やライブラリを閉じるときに保存を確認する。名前を付けて
+    ' 保存をキャンセルしても、保存できなくても (ライブラリと同じ名前のフォルダがある)、上書き保存・閉じる (はい)・
+    ' 終了 (はい) のあとも編集中のまま
+    <Fact>
+    Public Sub EditsKeptWhenFilteredOrSaveFails()
+        Dim frm = OpenBdav(番組("ニュース", &H15), 番組("ドラマ", &H14), 番組("天気", &H13))
+        Dim sLib = Path.Combine(TempDir(), "lib.pllb")
+        soltevan.modFile.SaveCsvFile(frm.dgrPLLIB, sLib)
+        frm.b編集 = False
+        frm.Close()
+        frm = OpenPLLib()
+        CallPrivate(frm, "OpenFile", New String() {sLib}, False)
+        frm.dgrPLLIB.Select(0)
+        frm.btnDelete.PerformClick()
+
+        FilterBy(frm, "該当なし")
+        Assert.Equal(0, frm.DataTable1.DefaultView.Count)
+        Using dlg As New Dialogs("Cancel", "Cancel")
+            frm.Close()
+            frm.MenuItemClose.PerformClick()
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.True(frm.Visible)
+        frm.btnFilterCancel.PerformClick()
+
+        Using dlg As New Dialogs("Cancel")
+            frm.MenuItemSaveName.PerformClick()
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.True(frm.b編集)
+        File.Delete(sLib)
+        Directory.CreateDirectory(sLib)
+        Using dlg As New Dialogs("OK")
+            frm.MenuItemListSave.PerformClick()
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.True(frm.b編集)
+        Using dlg As New Dialogs("Yes", "OK")
+            frm.MenuItemClose.PerformClick()
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.Equal(2, frm.DataTable1.DefaultView.Count)
+        Using dlg As New Dialogs("Yes", "OK")
+            frm.Close()
+            Assert.Equal(0, dlg.Left)
+        End Using
+        Assert.True(frm.Visible)
+        frm.b編集 = False
+        frm.Close()
+    End Sub
+
     ' 選択・検索・フィルタ: 全選択と反転、次を検索、セルの選択文字列で絞り込みと解除
     <Fact>
     Public Sub SelectFindAndFilter()
@@ -157,11 +220,7 @@ Public Class PLLibTests
         frm.MenuItemNextFind.PerformClick()
         Assert.Equal("ドラマ", frm.dgrPLLIB(frm.dgrPLLIB.CurrentRowIndex, 1))
 
-        frm.dgrPLLIB.CurrentCell = New DataGridCell(0, 1)
-        Dim txt = CType(frm.dgrPLLIB.TableStyles(0).GridColumnStyles(1), DataGridTextBoxColumn).TextBox
-        txt.Text = "ニュース"
-        txt.SelectAll()
-        frm.btnFilter.PerformClick()
+        FilterBy(frm, "ニュース")
         Assert.Equal(2, frm.DataTable1.DefaultView.Count)
         Assert.EndsWith(" > ニュース", frm.dgrPLLIB.CaptionText)
         frm.btnFilterCancel.PerformClick()
@@ -185,6 +244,17 @@ Public Class PLLibTests
         frm.MenuItemPlayList.PerformClick()
         Assert.Equal({"ＮＨＫ", "ニュース", "21:00:00", "00:30:00"}, {row("放送局"), row("番組名"), row("録画時刻"), row("録画時間")})
         Assert.Equal(#12/15/2026#, row("録画日"))
+        frm.b編集 = False
+        frm.Close()
+
+        ' EIT だけで SDT の無いストリーム: 番組情報は取れず、行はそのまま (エラーにならない)
+        frm = OpenBdav(番組("ニュース", &H15, Packet(&H12, {0, &H4E, &HF0, &H11, 4, 1, &HC1, 0, 0}, 188)))
+        frm.dgrPLLIB.CurrentRowIndex = 0
+        Using dlg As New Dialogs("OK")
+            frm.MenuItemStreamInfo.PerformClick()
+            Assert.Equal(1, dlg.Left)
+        End Using
+        Assert.Equal({"ＮＨＫ", "ニュース"}, {frm.DataTable1.Rows(0)("放送局"), frm.DataTable1.Rows(0)("番組名")})
         frm.b編集 = False
         frm.Close()
     End Sub
@@ -309,6 +379,17 @@ Public Class PLLibTests
         Assert.True(info.Visible)
         Assert.Contains("ニュース", info.txt番組情報.Text)
         Assert.Contains("内容", info.txt番組情報.Text)
+        ' 編集モードで録画時刻を空 (NullText の 00:00:00) にしても、行の表示は続く
+        frm.MenuItemAllowEdit.PerformClick()
+        frm.dgrPLLIB.CurrentCell = New DataGridCell(0, 4)
+        Dim style = frm.dgrPLLIB.TableStyles(0).GridColumnStyles(4)
+        CType(style, DataGridTextBoxColumn).TextBox.Text = "00:00:00"
+        frm.dgrPLLIB.EndEdit(style, 0, False)
+        Assert.True(IsDBNull(frm.DataTable1.Rows(0)("録画時刻")))
+        frm.dgrPLLIB.CurrentCell = New DataGridCell(0, 1)
+        Assert.Equal({"", "ニュース"}, {frm.StatusBarPanel5.Text, frm.StatusBarPanel2.Text})
+        Assert.Contains("ニュース", info.txt番組情報.Text)
+        frm.MenuItemAllowEdit.PerformClick()
         frm.MenuItemInfo.PerformClick()
         Assert.False(info.Visible)
         Dim closedSize = info.Size

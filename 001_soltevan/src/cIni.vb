@@ -122,8 +122,8 @@ Public Class cIni
 		Dim Max As Integer
 		Dim Max1 As Integer
 		' The result holds "key=value" entries, each ending in a null, as UTF-16 (2 bytes per
-		' character). retcode is the count of characters.
-		retcode = GetPrivateProfileSection(lpszSection, SettingsBuff, Convert.ToUInt32(32767), m_strIniFileName)
+		' character). The buffer size and retcode are counts of characters.
+		retcode = GetPrivateProfileSection(lpszSection, SettingsBuff, Convert.ToUInt32(SettingsBuff.Length / 2), m_strIniFileName)
 		For i = 0 To CInt(retcode.ToString) * 2 - 1 Step 2
 			ReDim Preserve ByteArray(z + 1)
 			' Each UTF-16 null becomes a tab. Example: "a=1\0b=2\0" becomes "a=1\tb=2\t".

@@ -168,6 +168,7 @@ Public Class clsPLAYLIST取得
 
 		nData = Length
 		If nData < 4 Then r.Close() : Return μpizza
+		r.Close()
 
 
 		' Bytes 2-3 of the block hold the item count, and entries start at byte 6.

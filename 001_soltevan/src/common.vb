@@ -59,7 +59,7 @@ Friend Module common
 
         If sTool = "" Then
             Dim sExe As String
-            sExe = FindExe(sFile)
+            sExe = FindExe(sFile.Trim(""""c))
             If sExe = "" Then Exit Sub
             If oProc Is Nothing Then
                 Shell("""" & sExe & """" & " " & sFile, AppWinStyle.NormalFocus)

@@ -116,8 +116,6 @@ Partial Public Class frmPLLIB
                     ' A date that does not parse throws. The inner Catch reports this file and
                     ' goes on to the next one.
                     Dim d As Date = Date.Parse(uB.録画日)
-                    ' This is set once per file, so after one stream matches under 旧情報を残す, the
-                    ' remaining streams of the same playlist are skipped as well.
                     bExist = False
                     If afilesEx Is Nothing OrElse afilesEx.Length = 0 Then
                         'PLNOが同じ番組の行を検索
@@ -147,6 +145,7 @@ Partial Public Class frmPLLIB
                         ' "003".
                         For Each sFileEx In afilesEx
                             n += 1
+                            bExist = False
                             For Each row In DataTable1.Rows
                                 If row(7) = sFileEx Then
                                     Select Case uマージ方法
@@ -457,8 +456,7 @@ lblError:
 
 #Region "リスト保存"
     Private Sub btnListSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemSaveName.Click, btnListSave.Click, mniListSave.Click
-        SaveList(sender)
-        b編集 = False
+        If SaveList(sender) <> "" Then b編集 = False
     End Sub
     Private Function SaveList(ByVal sender As Object) As String
         TopMost番組情報(False)
@@ -486,8 +484,8 @@ lblError:
                 Dim sFile As String = dlgSave.FileName
                 ' The return value is empty when the file is read-only, the save fails, or the
                 ' dialog is cancelled.
-                If IsReadOnry(sFile, "") Then Return ""
-                If SaveCsvFile(dgrPLLIB, sFile) = False Then Return "" 'CSVファイル保存処理
+                If IsReadOnry(sFile, "") Then Exit Try
+                If SaveCsvFile(dgrPLLIB, sFile) = False Then Exit Try 'CSVファイル保存処理
                 SetCurrentFile(sFile, True)
                 TopMost番組情報(True)
                 Return sFile

@@ -75,16 +75,17 @@ Partial Public Class frmPLLIB
             SetTextWidth()
         Else
 
-            StatusBarPanel1.Text = CStr(dgrPLLIB.Item(row, 0))
+            ' An empty (DBNull) cell shows as "".
+            StatusBarPanel1.Text = dgrPLLIB.Item(row, 0).ToString
 
-            StatusBarPanel2.Text = CStr(dgrPLLIB.Item(row, 1))
-            StatusBarPanel3.Text = Format(dgrPLLIB.Item(row, 2), "yy/MM/dd")
-            StatusBarPanel4.Text = CStr(dgrPLLIB.Item(row, 3))
-            StatusBarPanel5.Text = CStr(dgrPLLIB.Item(row, 4))
-            StatusBarPanel6.Text = CStr(dgrPLLIB.Item(row, 5))
+            StatusBarPanel2.Text = dgrPLLIB.Item(row, 1).ToString
+            StatusBarPanel3.Text = If(IsDBNull(dgrPLLIB.Item(row, 2)), "", Format(dgrPLLIB.Item(row, 2), "yy/MM/dd"))
+            StatusBarPanel4.Text = dgrPLLIB.Item(row, 3).ToString
+            StatusBarPanel5.Text = dgrPLLIB.Item(row, 4).ToString
+            StatusBarPanel6.Text = dgrPLLIB.Item(row, 5).ToString
             ' Panel 7 shows column 7 and panel 8 shows column 6. txtStream also reads column 7.
-            StatusBarPanel7.Text = CStr(dgrPLLIB.Item(row, 7))
-            StatusBarPanel8.Text = CStr(dgrPLLIB.Item(row, 6))
+            StatusBarPanel7.Text = dgrPLLIB.Item(row, 7).ToString
+            StatusBarPanel8.Text = dgrPLLIB.Item(row, 6).ToString
 
             If bDgr一括処理 Then
                 ShowCount()
@@ -105,8 +106,8 @@ Partial Public Class frmPLLIB
                 txtCell.Text = CStr(vCellValue)
             End If
 
-            txt番組名.Text = CStr(dgrPLLIB.Item(row, 1))
-            txtStream.Text = CStr(dgrPLLIB(row, 7))
+            txt番組名.Text = dgrPLLIB.Item(row, 1).ToString
+            txtStream.Text = dgrPLLIB(row, 7).ToString
             ' sColName needs an entry for every grid column index.
             ToolTipPL.SetToolTip(txtCell, sColName(col))
             SetTextWidth()
@@ -132,8 +133,8 @@ Partial Public Class frmPLLIB
         Dim b時刻 As Boolean
         Dim n文字数 As Integer
 
-        Dim s開始時刻 As String = CStr(dgrPLLIB.Item(row, 4))
-        Dim s秒 As String = CStr(dgrPLLIB.Item(row, 5))
+        Dim s開始時刻 As String = dgrPLLIB.Item(row, 4).ToString
+        Dim s秒 As String = dgrPLLIB.Item(row, 5).ToString
 
         ' These are ordinal string comparisons, so they only reject bad values when times are
         ' zero-padded "HH:mm" and "HH:mm:ss". "24:00" and above fail, and so does any text that
@@ -154,7 +155,7 @@ Partial Public Class frmPLLIB
         End If
 
 
-        Dim s放送順 As String = CStr(dgrPLLIB.Item(row, 0))
+        Dim s放送順 As String = dgrPLLIB.Item(row, 0).ToString
         s放送順 = s放送順 & ControlChars.CrLf
 
         s放送順 = s放送順 & dgrPLLIB.Item(row, 1)
@@ -318,7 +319,7 @@ Partial Public Class frmPLLIB
         Dim aryLen As Integer
 
         ' While True, ShowCurrentRowData fills only the status panels and the count. It is cleared
-        ' before the final refresh below.
+        ' before the final refresh below, or when loading fails.
         bDgr一括処理 = True
 
         If bAutoStreamInfo Then CancelFiter()
@@ -382,6 +383,7 @@ Partial Public Class frmPLLIB
             Me.ShowCurrentRowData()
             AutoSizeCols()
         Catch ex As System.Exception
+            bDgr一括処理 = False
             MsgBox(ex.ToString, MsgBoxStyle.Critical)
         End Try
     End Sub
@@ -440,8 +442,8 @@ Partial Public Class frmPLLIB
 
     ''' <summary>
     ''' Returns True when the caller should abort, which happens on Cancel, a read-only library
-    ''' file, or an empty path from SaveList. No prompt is shown unless b編集 is set and the view has
-    ''' rows.
+    ''' file, a failed save, or an empty path from SaveList. No prompt is shown unless b編集 is set
+    ''' and the table has rows, filtered out or not.
     ''' </summary>
     Private Function CheckSave() As Boolean
         Dim mgr As BindingManagerBase
@@ -450,7 +452,7 @@ Partial Public Class frmPLLIB
         End With
 
         Dim nCount As Integer
-        nCount = mgr.Count
+        nCount = DataTable1.Rows.Count
 
         ' Each of the three buttons returns or falls through to False; only the Yes branches can
         ' abort.
@@ -464,7 +466,7 @@ Partial Public Class frmPLLIB
                         Dim sFile As String
                         sFile = GetDir(sCurrentFolder) & sCurrentLibFile
                         If IsReadOnry(sFile, "") Then Return True
-                        SaveCsvFile(dgrPLLIB, sFile)
+                        If Not SaveCsvFile(dgrPLLIB, sFile) Then Return True
                         Return False
                     Else
                         Dim sFile As String
@@ -524,9 +526,9 @@ Partial Public Class frmPLLIB
             Dim sFile As String
             sFile = GetDir(sCurrentFolder) & sCurrentLibFile
             If IsReadOnry(sFile, "") Then Exit Sub
-            SaveCsvFile(dgrPLLIB, sFile)
+            If Not SaveCsvFile(dgrPLLIB, sFile) Then Exit Sub
         Else
-            SaveList(sender)
+            If SaveList(sender) = "" Then Exit Sub
         End If
         b編集 = False
     End Sub
@@ -539,6 +541,7 @@ Partial Public Class frmPLLIB
         Dim frmGaiji As New frmARIBGaiji
         LoadARIBGaiji("cc_gaiji.ini")
         frmGaiji.ShowDialog(Me)
+        frmGaiji.Dispose()
         LoadARIBGaijiPLLib()
         TopMost番組情報(True)
     End Sub

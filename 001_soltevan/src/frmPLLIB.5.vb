@@ -25,9 +25,8 @@ Partial Public Class frmPLLIB
         ' without this event; Mono raises it, so it ends here.
         If oIni Is Nothing Then Exit Sub
         Try
-            ' The binding count is the number of rows in the current filtered view. If a filter
-            ' leaves it empty, the save prompt is skipped even when b編集 is set.
-            r = Me.dgrPLLIB.BindingContext(Me.dgrPLLIB.DataSource, Me.dgrPLLIB.DataMember).Count
+            ' All rows of the table count, so a filter that shows none still gets the save prompt.
+            r = Me.DataTable1.Rows.Count
             ' A child window prompts only while its parent is closing. Otherwise it goes straight
             ' to saving settings and hiding.
             If b編集 And r > 0 AndAlso Not (b子画面 And Not b親画面閉じる) Then
@@ -38,12 +37,11 @@ Partial Public Class frmPLLIB
                     Dim n As String
                     If sCurrentFolder <> "" And sCurrentLibFile <> "" Then
                         n = common.GetDir(sCurrentFolder) & sCurrentLibFile
-                        If Trim(n) = "" OrElse common.IsReadOnry(n, "") Then
+                        ' A read-only file or a failed save cancels the close to keep the edits.
+                        If Trim(n) = "" OrElse common.IsReadOnry(n, "") OrElse Not modFile.SaveCsvFile(Me.dgrPLLIB, n) Then
                             bCancelClose = True
                             e.Cancel = True
                             Exit Sub
-                        Else
-                            modFile.SaveCsvFile(Me.dgrPLLIB, n)
                         End If
                     Else
                         ' SaveList returns the chosen path. An empty result means no file was

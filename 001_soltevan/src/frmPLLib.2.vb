@@ -449,10 +449,13 @@ Partial Public Class frmPLLIB
         Dim sf As New StringFormat(StringFormat.GenericTypographic)
         Dim str As String = txtCell.Text
         Dim w1 As Single = g.MeasureString(str, txtCell.Font).Width + 5
+        g.Dispose()
 
         g = Graphics.FromHwnd(txtStream.Handle)
         str = txtStream.Text
         Dim w2 As Single = g.MeasureString(str, txtStream.Font).Width + 5
+        g.Dispose()
+        sf.Dispose()
         txtStream.SetBounds(Me.Width - w2, txtStream.Top, w2, txtStream.Height)
 
         ' The title box takes the width left between txtCell and txtStream.
@@ -597,6 +600,8 @@ Partial Public Class frmPLLIB
             End If
         Catch ex As Exception
             MsgBox(ex.ToString, MsgBoxStyle.Critical)
+        Finally
+            FBD.Dispose()
         End Try
 
         ' After an exception, the previous folder is returned.

@@ -203,6 +203,8 @@ Module modTS
                 nIndex = nIndex + nSize
             Loop
         Loop
+        ' With no service found, SRV(1) stays an empty entry (service_id 0, no name).
+        If SRV.Length = 1 Then ReDim Preserve SRV(1)
 
         st詳細.放送局 = SRV(1).service_name
 
@@ -313,6 +315,7 @@ Module modTS
 
         nIndex = 3
         BA1 = GetByteArray(BA, nIndex, nNum)
+        If nNum = 0 Then nIndex = nIndex + 1
         s詳細.番組名 = o番組情報.GetText(BA1, 0, nNum - 1)
         BA1 = GetByteArray(BA, nIndex, nNum)
         o番組情報.Reset呼び出し制御()
@@ -336,6 +339,7 @@ Module modTS
                     Exit While
                 End If
                 BA1 = GetByteArray(BA, nIndex, nNum)
+                If nNum = 0 Then nIndex = nIndex + 1
                 nIndex2 = BA項目記述.Length
                 ReDim Preserve BA項目記述(nIndex2 + nNum - 1)
                 Array.Copy(BA1, 0, BA項目記述, nIndex2, nNum)
@@ -351,6 +355,7 @@ Module modTS
                 o詳細情報.WriteNewLine()
                 o詳細情報.Reset呼び出し制御()
                 BA1 = GetByteArray(BA, nIndex, nNum)
+                If nNum = 0 Then nIndex = nIndex + 1
                 nIndex2 = BA項目記述.Length
                 ReDim Preserve BA項目記述(nIndex2 + nNum - 1)
                 Array.Copy(BA1, 0, BA項目記述, nIndex2, nNum)
@@ -411,6 +416,7 @@ Module modTS
         Dim BA_Selected() As Byte
         Dim brSTR As System.IO.FileStream = _
             New System.IO.FileStream(sInFile, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
+        Try
 
         LenI = brSTR.Length
         lSize = LenI
@@ -460,7 +466,7 @@ Module modTS
                     If b強制終了 Then End
                     nRead = brSTR.Read(BA, 0, nBytes * BUF)
                     If nRead > 0 Then
-                        nLen = CInt(nRead / nBytes - 1)
+                        nLen = nRead \ nBytes - 1
 
                         nPos = 0
 
@@ -642,8 +648,9 @@ End_At_Reversal:
             Loop Until bEOF
             If alPacket.Count > 0 Then
                 ReDim Preserve ByteArraySIT(nLen1 - 4)
+            Else
+                ReDim Preserve ByteArraySIT(nLen1 - 1)
             End If
-            ReDim Preserve ByteArraySIT(nLen1 - 1)
 
             brSTR.Close()
             '対象ストリームのPID/service_idを取得
@@ -667,6 +674,9 @@ labQResult_ERROR:
         Else
             Return False
         End If
+        Finally
+            brSTR.Close()
+        End Try
     End Function
 
     Public Function GetSDT(ByVal br As IO.FileStream, _
@@ -687,7 +697,7 @@ labQResult_ERROR:
             If b強制終了 Then End
             nRead = br.Read(BA, 0, nBytes * BUF)
             If nRead > 0 Then
-                nBufMax = CInt((nRead / nBytes) - 1)
+                nBufMax = nRead \ nBytes - 1
                 For lLoop = 0 To nBufMax
                     'Array位置調整
                     lPos = (nBytes * lLoop) + nSyncCol
@@ -731,7 +741,7 @@ labQResult_ERROR:
             If b強制終了 Then End
             nRead = br.Read(BA, 0, nBytes * BUF)
             If nRead > 0 Then
-                nBufMax = CInt((nRead / nBytes) - 1)
+                nBufMax = nRead \ nBytes - 1
                 For lLoop = 0 To nBufMax
                     'Array位置調整
                     lPos = (nBytes * lLoop) + nSyncCol
