@@ -46,24 +46,29 @@ Public Class SolteVanTests
     End Sub
 
     ' 中間ファイル作成 → 字幕抽出を抽出ボタンから: 188/192 バイトのパケット、テキストと HTML、ログ
+    ' (長さ 0 のデータユニットが最後にあっても字幕は出る)
     <Theory>
     <InlineData(188, False)>
     <InlineData(192, True)>
     Public Sub ExtractBothSteps(ByVal nBytes As Integer, ByVal bHTML As Boolean)
         Dim d = TempDir()
         Dim sIn = Path.Combine(d, "in.m2ts"), sMid = Path.Combine(d, "mid.ts"), sOut = Path.Combine(d, "out.txt"), sLog = Path.Combine(d, "out.log")
-        MakeTs(sIn, nBytes, Unit(&H20, 字幕テスト))
+        MakeTs(sIn, nBytes, Unit(&H20, 字幕テスト), Unit(&H20, {}))
         Dim frm = OpenMain()
         frm.TextBox1.Text = sIn : frm.TextBox2.Text = sMid : frm.TextBox3.Text = sOut : frm.TextBox4.Text = sLog
         frm.RadioButton3.Checked = True
         frm.chkLogFile.Checked = True
         frm.chkHTML.Checked = bHTML
-        frm.btn抽出.PerformClick()
+        ' エラーも、字幕ファイルが空になったときの削除の確認も出ない
+        Using dlg As New Dialogs("OK", "No")
+            frm.btn抽出.PerformClick()
+            Assert.Equal(2, dlg.Left)
+        End Using
 
         Assert.Equal(nBytes, CInt(frm.txtByte.Text))
         Assert.Equal("1F0", frm.txtPMT_PID.Text)
         Assert.Equal("130", frm.txtPID.Text)
-        Assert.Equal(nBytes, New FileInfo(sMid).Length)
+        Assert.Equal(2 * nBytes, New FileInfo(sMid).Length)
         If bHTML Then sOut = Path.ChangeExtension(sOut, ".html")
         Dim sText = File.ReadAllText(sOut, Text.Encoding.GetEncoding(932))
         Assert.Contains("字幕テスト", sText)
@@ -170,6 +175,11 @@ Public Class SolteVanTests
             Assert.Equal(0, dlg.Left)
         End Using
         Assert.Equal({sTool2, sTool2}, {frm.btnTool3.Tag, frm.btnToolLog.Tag})
+        ' ツールの付いていないボタンのパス変更は、どのツールのパスも変えない
+        Using dlg As New Dialogs(sTool)
+            ClickToolMenu(frm, frm.btnTool1, "パス変更")
+        End Using
+        Assert.Equal("", CStr(frm.btnTool1.Tag))
 
         frm.TextBox1.Text = sIn : frm.TextBox2.Text = Path.Combine(d, "mid.ts") : frm.TextBox3.Text = sOut : frm.TextBox4.Text = sLog
         frm.RadioButton3.Checked = True
@@ -257,6 +267,34 @@ Public Class SolteVanTests
             frm.btnPLAYLIST.PerformClick()
         End Using
         Assert.Equal("_ＮＨＫ_ニュース", sShown)
+
+        ' PLAYLIST が無くストリームから読んだ番組情報: 録画日 (日時の文字列) は書式リセットで書き直り、
+        ' 録画日時の無いストリームでは編集欄は空のまま
+        For Each stream In {SitPacket("ＢＳ", "映画", #12/16/2026#, {&H22, 0, 0, 1, 0, 0}), New Byte(375) {}}
+            Dim d2 = MakeBdav(TempDir(), 番組("ニュース", &H15, stream))
+            frm.TextBox1.Text = Path.Combine(d2, "STREAM", "00001.m2ts")
+            frm.TextBox5.Text = ""
+            Using dlg As New Dialogs(Sub(f As soltevan.frmPLAYLIST)
+                                         Try
+                                             f.btn書式リセット.PerformClick()
+                                             sShown = f.txt録画日編集.Text
+                                         Catch ex As Exception
+                                             sShown = ex.Message
+                                         End Try
+                                         f.btnClose.PerformClick()
+                                     End Sub)
+                frm.btnPLAYLIST.PerformClick()
+                Assert.Equal(0, dlg.Left)
+            End Using
+            Assert.Equal(If(stream.Length = 188, "261216", ""), Left(sShown, 6))
+        Next
+    End Sub
+
+    ' チャンネル: サービスID の下位バイトを 8 で割った整数部で ch.ini の表を引く
+    <Fact>
+    Public Sub ChannelFromServiceId()
+        soltevan.modChannel.sCh(31) = "3"
+        Assert.Equal("035", soltevan.modChannel.GetChFromSID(1036))
     End Sub
 
     ' 詳細設定と DRCS 外字: 画面で変えて保存した値が設定と外字表に残る

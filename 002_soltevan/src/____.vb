@@ -371,7 +371,7 @@ Module mod字幕抽出
 
             If Len <= 0 Then Exit While
 
-            PosUpper = Len / nBytes - 1
+            PosUpper = Len \ nBytes - 1
             Pos2 = 0
             For nPos = 0 To PosUpper
                 PosBase = nBytes * nPos
@@ -461,6 +461,7 @@ Module mod字幕抽出
         sbpPrc.Text = "中間ファイルPID取得中..."
         PID = 中間ファイルPID取得(FS_入力)
         If PID < 0 Then
+            FS_入力.Close()
             Return False
         End If
         txtByte.Text = nBytes
@@ -939,7 +940,7 @@ Module mod字幕抽出
                                             Len = B_Buff(I) * &H10000 + _
                                                   B_Buff(I + 1) * &H100 + _
                                                   B_Buff(I + 2)
-                                            If I + Len >= nBytes Then Exit For
+                                            If I + Len >= B_Buff.Length Then Exit For
                                             I += (2 + Len)
                                     End Select
                                 Case Is >= &H20
@@ -1238,7 +1239,7 @@ Module mod字幕抽出
                                                                 WriteByte(SW_OUT, Addr, X, &HA5, X)
                                                             End If
                                                         Case &HC1 To &HCF
-                                                            WriteGaiji(SW_OUT, Addr, GG, X, GG - &H80, X - &H80)
+                                                            WriteGaiji(SW_OUT, Addr, GG, X, GG, X - &H80)
                                                         Case 終端符号.DRCS_0
                                                             WriteLog(Addr, X, , , , "2byteDRCS")
                                                         Case 終端符号.MACRO
@@ -1342,10 +1343,10 @@ Module mod字幕抽出
 
                 End If
                 'データユニット終端
-                If Not (oDataUnit.data_unit_size = 1 And _
+                If oDataUnit.data_unit_size > 0 AndAlso Not (oDataUnit.data_unit_size = 1 AndAlso _
                         oDataUnit.ByteArray(oDataUnit.data_unit_size - 1) = &HC) Then
                     ' Every unit, whatever its parameter, gets the end marker or log line, unless
-                    ' it is the single byte 0x0C.
+                    ' it is empty or the single byte 0x0C.
                     If bデータ終端 Then
                         WriteString(oDataUnit.AddressArray(oDataUnit.data_unit_size - 1), _
                                     oDataUnit.ByteArray(oDataUnit.data_unit_size - 1), _
@@ -1356,7 +1357,7 @@ Module mod字幕抽出
                 End If
             Next
 
-            If bHTML Then
+            If bHTML AndAlso oDataUnit.data_unit_size > 0 Then
                 WriteString(oDataUnit.AddressArray(oDataUnit.data_unit_size - 1) + 1, 0, 0, "", True)
             End If
 
@@ -1991,7 +1992,7 @@ Module mod字幕抽出
 
         If Not bふりがな出力中 Then
             Len = ふりがな以外データ.Length - 1
-            ReDim Preserve ふりがな以外データ(Len)
+            ReDim Preserve ふりがな以外データ(Len + 1)
             ふりがな以外データ(Len) = X
         End If
 

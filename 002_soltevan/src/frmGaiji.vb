@@ -80,6 +80,7 @@ Public Class frmGaiji
                 oBmp = .pic
                 oGr = System.Drawing.Graphics.FromImage(oBmp)
                 oGr2 = picGaiji.CreateGraphics()
+                oGr.Dispose() : oGr2.Dispose()
                 picGaiji.Image = .pic
             End If
             txtGaijiName.Text = .Name

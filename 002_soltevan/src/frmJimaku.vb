@@ -248,7 +248,7 @@ Public Class frmJimaku
                     ' Bottom-docked with auto height: a 768 screen, 100 content and 20 frame put
                     ' the top at 648.
                     yTop = yDesktop - xHtml - dif
-                    yHei = yDesktop
+                    yHei = xHtml + dif
                 Else
                     yHei = Me.Height
                     yTop = yDesktop - yHei

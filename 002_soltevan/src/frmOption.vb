@@ -91,9 +91,9 @@ Public Class frmOption
 			Me.chkPLLIB自動表示.Checked = bPLLIB自動表示
 			Me.chkCOL.Enabled = bカラー
 			Me.grbColor.Enabled = bカラー And bカスタムカラー
-			Me.txt9.Enabled = bカラー
-			Me.btn9.Enabled = bカラー
-			Me.btn10.Enabled = bカラー
+			Me.txt9.Enabled = bHLC And bカラー
+			Me.btn9.Enabled = bHLC And bカラー
+			Me.btn10.Enabled = bHLC And bカラー
 			Me.cbo句点.Enabled = b句点
 			Me.cbo読点.Enabled = b読点
 			Me.cboPAPF.Enabled = bPAPF
@@ -124,6 +124,8 @@ Public Class frmOption
 			cmbFontSizeHTML.Text = nFontSizeHTML
 		Catch ex As Exception
 			MsgBox(ex.ToString, MsgBoxStyle.Critical)
+			' Half-loaded settings must not be saved with OK, so the window closes as with Cancel.
+			Me.Close()
 		End Try
 	End Sub
 
@@ -135,8 +137,9 @@ Public Class frmOption
 		Dim Dlg As New ColorDialog()
 		Dlg.SolidColorOnly = True
 		Dlg.AnyColor = True
-		' The dialog opens on the button's current background colour.
-		Dlg.Color = sender.BackColor
+		' The dialog opens on the stored colour: the text colour of btn0 to btn7, the background
+		' of the others.
+		Dlg.Color = IIf(sender Is btn8 Or sender Is btn9 Or sender Is btn10, sender.BackColor, sender.ForeColor)
 		Dlg.AllowFullOpen = True			'色定義可能
 		Dlg.SolidColorOnly = False			'単色限定無し
 		' ColorDialog custom colours are in BGR order, not the ARGB order of Color.ToArgb.

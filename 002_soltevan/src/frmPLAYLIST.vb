@@ -197,21 +197,24 @@ Partial Public Class frmPLAYLIST
         Dim tmp As DateTime
         ' Dispatches on the control's Name string through late binding, so renaming any of the
         ' three format boxes silently stops its refresh.
-        Select Case sender.name
-            Case "txt録画日書式"
-                ' The date text must be exactly yyyy/MM/dd, or ParseExact throws out of this
-                ' handler.
-                tmp = DateTime.ParseExact(txt録画日.Text, _
-                "yyyy/MM/dd", New System.Globalization.CultureInfo("ja-JP"))
-                dtDATE = CDate(tmp.ToString("yyyy/MM/dd"))
-                txt録画日編集.Text = Format(dtDATE, txt録画日書式.Text)
-            Case "txt録画時刻書式"
-                dtDATE = CDate(txt録画時刻.Text)
-                txt録画時刻編集.Text = Format(dtDATE, txt録画時刻書式.Text)
-            Case "txt録画時間書式"
-                dtDATE = CDate(txt録画時間.Text)
-                txt録画時間編集.Text = Format(dtDATE, txt録画時間書式.Text)
-        End Select
+        ' A source box that is empty or does not parse leaves its edit box as it is.
+        Try
+            Select Case sender.name
+                Case "txt録画日書式"
+                    ' The date text is read as ShowPLAYLIST reads it, so a date with a time (from a
+                    ' stream) works too.
+                    tmp = DateTime.Parse(txt録画日.Text)
+                    dtDATE = CDate(tmp.ToString("yyyy/MM/dd"))
+                    txt録画日編集.Text = Format(dtDATE, txt録画日書式.Text)
+                Case "txt録画時刻書式"
+                    dtDATE = CDate(txt録画時刻.Text)
+                    txt録画時刻編集.Text = Format(dtDATE, txt録画時刻書式.Text)
+                Case "txt録画時間書式"
+                    dtDATE = CDate(txt録画時間.Text)
+                    txt録画時間編集.Text = Format(dtDATE, txt録画時間書式.Text)
+            End Select
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub btnOpen1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen1.Click, Button1.Click, Button2.Click

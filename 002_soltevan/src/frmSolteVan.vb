@@ -1039,7 +1039,7 @@ process_error:
     ''' that name, since several file kinds can share one tool.
     ''' </summary>
     Private Sub OnUpdatePath(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim i As Integer
+        Dim i As Integer = -1
         Dim s1 As String = cmn.SourceControl.Text
         Dim mnu As MenuItem
 
@@ -1049,6 +1049,8 @@ process_error:
                 Exit For
             End If
         Next
+        ' A button with no tool has no path to change.
+        If i < 0 Then Exit Sub
 
         Dim ofd As New OpenFileDialog
 

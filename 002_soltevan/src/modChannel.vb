@@ -59,7 +59,7 @@ Module modChannel
         ' 1-8	1-12	1-11	リージョンコード
         ' 1-7	1-24	1-20	番組ID
 
-        s放送局種別 = CInt((2047 - Int(SID / 1024)) * 16 + (SID Mod 256) / 8 Mod 16)
+        s放送局種別 = CInt((2047 - Int(SID / 1024)) * 16 + (SID Mod 256) \ 8 Mod 16)
         ' For SID 1032: (2047-1)*16 + 8/8 Mod 16 = 32737, so sCh(31) is read.
         GetChFromSID = sCh(32768 - s放送局種別)
 

@@ -232,6 +232,7 @@ Module modGaiji
 							Dim pic2 As New Bitmap(pic1.Width, pic1.Height)
 							Dim g As Graphics = Graphics.FromImage(pic2)
 							g.DrawImage(pic1, 0, 0, pic1.Width, pic1.Height)
+							g.Dispose() : pic1.Dispose()
 							.pic = pic2
 						End If
 						.bOutput = Val(oIniGaiji.GetIniString(.Hash)) <> 0

@@ -190,6 +190,7 @@ L0:
         Dim nSizeT As Integer
         Dim ii As Integer = 3
         BAT = GetByteArray(BA, ii, nSizeT)
+        If nSizeT = 0 Then ii = ii + 1
         Dim myResult As clsPLAYLIST取得.番組
         myResult.番組名 = o番組情報.GetText(BAT, 0, nSizeT - 1)
 
@@ -215,6 +216,7 @@ L0:
                 i項目記述長 = i項目記述長 + 1
                 If i項目記述長 >= nSize Then Exit Do
                 BAT = GetByteArray(BA, i項目記述長, nSizeT)
+                If nSizeT = 0 Then i項目記述長 = i項目記述長 + 1
                 nTotal = BA項目記述.Length
 
                 ReDim Preserve BA項目記述(nTotal + nSizeT - 1)
@@ -235,6 +237,7 @@ L0:
                 o詳細情報.Reset呼び出し制御()
 
                 BAT = GetByteArray(BA, i項目記述長, nSizeT)
+                If nSizeT = 0 Then i項目記述長 = i項目記述長 + 1
                 nTotal = BA項目記述.Length
 
                 ReDim Preserve BA項目記述(nTotal + nSizeT - 1)
@@ -346,7 +349,7 @@ L0:
                     Exit Do
                 End If
 
-                lTotal = CInt((nTotalPacket / nBytes) - 1)  '　読んだパケット数 - 1
+                lTotal = nTotalPacket \ nBytes - 1  '　読んだパケット数 - 1
                 p = 0                     '　目的バイトの存在位置
                 For n = 0 To lTotal
                     i = nBytes * n
