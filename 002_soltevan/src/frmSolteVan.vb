@@ -672,7 +672,6 @@ process_error:
             Dim zIn As String = oIni.GetIniString(vIn)
             Dim zMid As String = oIni.GetIniString(vMid)
             Dim zOut As String = oIni.GetIniString(vOut)
-            zLogFile = oIni.GetIniString(vLogFile)
 
             Dim zPL As String = oIni.GetIniString(vPL)
 
@@ -1385,26 +1384,26 @@ process_error:
                 ' CurrentRowIndex is -1 when no row is current.
                 If n >= 0 Then
 
-                    TextBox1.Text = frmPLLIB.dgrPLLIB.Item(n, 7)
-                    TextBox5.Text = frmPLLIB.dgrPLLIB.Item(n, 8)
+                    TextBox1.Text = frmPLLIB.dgrPLLIB.Item(n, 列.STREAM)
+                    TextBox5.Text = frmPLLIB.dgrPLLIB.Item(n, 列.PLAYLIST)
                     Me.WindowState = FormWindowState.Normal
 
                     Dim bPrg As Boolean
                     Dim s As String
 
-                    s = frmPLLIB.dgrPLLIB.Item(n, 9)
+                    s = frmPLLIB.dgrPLLIB.Item(n, 列.字幕ファイル)
 
                     If Trim(s) <> "" Then
                         TextBox3.Text = s
                         bPrg = True
                     End If
 
-                    s = frmPLLIB.dgrPLLIB.Item(n, 10)
+                    s = frmPLLIB.dgrPLLIB.Item(n, 列.中間ファイル)
                     If Trim(s) <> "" Then
                         TextBox2.Text = s
                         bPrg = True
                     End If
-                    s = frmPLLIB.dgrPLLIB.Item(n, 11)
+                    s = frmPLLIB.dgrPLLIB.Item(n, 列.ログファイル)
                     If Trim(s) <> "" Then
                         TextBox4.Text = s
                         bPrg = True

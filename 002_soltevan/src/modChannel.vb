@@ -49,30 +49,30 @@ Module modChannel
     End Function
 
     Public Function GetChFromSID(ByVal SID As Integer) As String
-        Dim s放送局種別 As Integer      '地デジ、BS、CS
-        Dim s事業社識別 As Integer
-        Dim sリージョン識別 As Integer
-        Dim s番組ID識別 As Integer
+        Dim n放送局種別 As Integer      '地デジ、BS、CS
+        Dim n事業社識別 As Integer
+        Dim nリージョン識別 As Integer
+        Dim n番組ID識別 As Integer
 
         ' 地デジ	BS	    CS110	物理チャンネル
         ' 0	    1,2,3,4	5	    放送種別コード
         ' 1-8	1-12	1-11	リージョンコード
         ' 1-7	1-24	1-20	番組ID
 
-        s放送局種別 = CInt((2047 - Int(SID / 1024)) * 16 + (SID Mod 256) \ 8 Mod 16)
+        n放送局種別 = CInt((2047 - Int(SID / 1024)) * 16 + (SID Mod 256) \ 8 Mod 16)
         ' For SID 1032: (2047-1)*16 + 8/8 Mod 16 = 32737, so sCh(31) is read.
-        GetChFromSID = sCh(32768 - s放送局種別)
+        GetChFromSID = sCh(32768 - n放送局種別)
 
         ' Entries that are unset or lack a positive leading number give an empty string.
         If Val(GetChFromSID) > 0 Then
             ' 各々の要素を抽出
-            s事業社識別 = Int((SID Mod 1024) / 128) * 2
-            sリージョン識別 = Val(GetChFromSID)
-            s番組ID識別 = SID Mod 8 + 1
+            n事業社識別 = Int((SID Mod 1024) / 128) * 2
+            nリージョン識別 = Val(GetChFromSID)
+            n番組ID識別 = SID Mod 8 + 1
 
             ' With sCh(31) = "3", SID 1032 gives 0*100 + 3*10 + 1 = "031".
             GetChFromSID = Format( _
-                            s事業社識別 * 100 + sリージョン識別 * 10 + s番組ID識別, _
+                            n事業社識別 * 100 + nリージョン識別 * 10 + n番組ID識別, _
                             "000")
 
         Else

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On 
 
-Module modPID取得_vb
+Module modPID取得
     '****************************************************************
     ' PATテーブルからPMTパケットのパケットIDを取得する
     ' ARIB STD-B10 5.1.2. PAT(Program Association Table)参照
@@ -21,19 +21,19 @@ Module modPID取得_vb
         Dim aByte1 As Byte = CType(PMT_PID Mod 256, Byte)
 
         Dim BA(nBytes) As Byte
-        Dim lFize As Long
+        Dim lSize As Long
         Dim lPos As Long
         Dim n1 As Integer
         Dim p As Integer
-        lFize = br.Length
+        lSize = br.Length
         lPos = br.Position
         Do
             If b強制終了 Then End
             '　TSパケットの読み込み
-            n1 = CType(lPos * 100 / lFize, Integer)
+            n1 = CType(lPos * 100 / lSize, Integer)
             If Not n1 = p Then
                 ProgressBar.Value = n1
-                sbp.Text = Format(Int((lPos / (1000 * 1000))), "#,#") & "/" & Format(Int(lFize / (1000 * 1000)), "#,#MB")
+                sbp.Text = Format(Int((lPos / (1000 * 1000))), "#,#") & "/" & Format(Int(lSize / (1000 * 1000)), "#,#MB")
                 p = n1
                 System.Windows.Forms.Application.DoEvents()
             End If
@@ -67,7 +67,7 @@ Module modPID取得_vb
                         ' Mod 224 clears the three reserved high bits when they are all set. For
                         ' example, 0xE1,0x30 gives 304.
                         Dim myPID As Integer = (bt12 Mod 224) * 256 + bt13
-                        Return CType(myPID, Integer)
+                        Return myPID
                     End If
                     ii = ii + 3
                     If ii + 1 >= nBytes Then Exit Do
@@ -99,7 +99,7 @@ Module modPID取得_vb
         ' nBytes is re-detected from the first packet read, and BA is resized afterwards to fit
         ' it.
         Dim BA(nBytes) As Byte
-        Dim lFize As Long
+        Dim lSize As Long
         Dim lPos As Long
         Dim n1 As Integer
         Dim p As Integer
@@ -118,9 +118,8 @@ Module modPID取得_vb
         '　PID手動指定の場合
         If bPID手動設定 Then
             Dim tx As String = InputBox("抽出対象のPIDを設定してください。(16進)", , "0000")
-            Dim iDemo As Integer
-            If Integer.TryParse(tx, Globalization.NumberStyles.HexNumber, System.Globalization.NumberFormatInfo.InvariantInfo, iDemo) Then
-                Dim nPid As Integer = iDemo
+            Dim nPid As Integer
+            If Integer.TryParse(tx, Globalization.NumberStyles.HexNumber, System.Globalization.NumberFormatInfo.InvariantInfo, nPid) Then
                 ' A valid PID is returned negated so callers can tell it from a detected one. The
                 ' default "0000" or an out-of-range value falls through to the automatic search,
                 ' while unparsable input returns 0.
@@ -131,18 +130,18 @@ Module modPID取得_vb
             End If
         End If
 
-        lFize = br.Length
+        lSize = br.Length
         ' The search starts at the middle packet boundary. For example, 1,000,000 bytes with
         ' 188-byte packets starts at 499,892.
-        lPos = CType(Int((lFize / nBytes) / 2) * nBytes, Long)
+        lPos = CType(Int((lSize / nBytes) / 2) * nBytes, Long)
         br.Position = lPos
         Do
             If b強制終了 Then End
             '　TSパケットの読み込み
-            n1 = CType(lPos * 100 / lFize, Integer)
+            n1 = CType(lPos * 100 / lSize, Integer)
             If Not n1 = p Then
                 ProgressBar.Value = n1
-                sbp.Text = Format(Int((lPos / (1000 * 1000))), "#,#") & "/" & Format(Int(lFize / (1000 * 1000)), "#,#MB")
+                sbp.Text = Format(Int((lPos / (1000 * 1000))), "#,#") & "/" & Format(Int(lSize / (1000 * 1000)), "#,#MB")
                 p = n1
                 System.Windows.Forms.Application.DoEvents()
             End If
@@ -171,7 +170,7 @@ Module modPID取得_vb
                         bt1 = BA(ii + 2)
                         bt2 = BA(ii + 3)
                         nPid = (bt1 Mod 224) * 256 + bt2
-                        Return CType(nPid, Integer)
+                        Return nPid
                     End If
                 Loop While ii < nBytes
             End If

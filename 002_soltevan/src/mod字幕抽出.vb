@@ -107,8 +107,8 @@ Module mod字幕抽出
     'タグ出力
     Public bHTML As Boolean
     ''' <summary>
-    ''' In HTML, furigana are wrapped in &lt;sub&gt;. 1146 closes the tag and 1158 reopens it around
-    ''' an ACPS break.
+    ''' In HTML, furigana are wrapped in &lt;sub&gt;. The ACPS handling in 字幕抽出 closes the tag
+    ''' before its break and reopens it after.
     ''' </summary>
     Public Const HTML_FURIGANA_L As String = "<sub>"
     Public Const HTML_FURIGANA_R As String = "</sub>"
@@ -126,7 +126,8 @@ Module mod字幕抽出
     Public Const HTML_FOOT As String = ""
     ''' <summary>
     ''' These tags are written with "_" where the tag needs a space, so the space-to-&amp;nbsp; pass
-    ''' at 1223 leaves them whole. The matching _OK constants put the real spaces back afterwards.
+    ''' at the end of 字幕抽出 leaves them whole. The matching _OK constants put the real spaces
+    ''' back afterwards.
     ''' Each colour switch starts with &lt;/font&gt;, which closes the previous colour first.
     ''' </summary>
     Public Const HTML_COLOR_L1 As String = "</font><font_color="""
@@ -479,7 +480,7 @@ Module mod字幕抽出
 
         If bLog Then
             ' The log is always Shift_JIS (code page 932), whatever the output encoding is.
-            swLog = New StreamWriter(sLogFile, False, Encoding.GetEncoding(932))
+            swLog = New StreamWriter(sLogFile, False, Encoding.GetEncoding(文字コード.シフトJIS))
         End If
 
         If bLog Then
@@ -537,7 +538,7 @@ Module mod字幕抽出
             HLC出現 = False
             HLC出現後 = False
 
-            ' The header is the first thing written to 字幕データ. The Replace calls at 1223 and in
+            ' The header is the first thing written to 字幕データ. The &nbsp; Replace calls below and
             ' ReplaceHLCText rely on the decoded text starting with exactly this string.
             If bHTML Then
                 If bカラー Then
@@ -859,8 +860,8 @@ Module mod字幕抽出
                                                             ' The 0x20 intermediate marks a DRCS set. Adding
                                                             ' 0x80 to its final byte keeps it apart from the
                                                             ' plain sets: final 0x41 becomes 0xC1, which the
-                                                            ' 0xC1 to 0xCF cases at 900 and 1100 send to
-                                                            ' WriteGaiji.
+                                                            ' 0xC1 to 0xCF cases of the GL and GR decoding
+                                                            ' send to WriteGaiji.
                                                             bytARIB = B_Buff(I) + &H80
                                                             Select Case X
                                                                 Case &H28
@@ -976,8 +977,8 @@ Module mod字幕抽出
                                                     ' Both bytes of a GL kanji are shifted by 0x80 into
                                                     ' EUC-JP form, so 0x30 0x21 becomes 0xB0 0xA1. A
                                                     ' second byte outside 0x20 to 0x7E is logged and
-                                                    ' stepped back over by 872, so it is decoded on its
-                                                    ' own next.
+                                                    ' stepped back over by I -= 1, so it is decoded on
+                                                    ' its own next.
                                                     If &H20 <= Kanji1 And Kanji1 < &H7F Then
                                                         If CheckKigou2(SW_OUT, Addr, X, Kanji1, X + &H80, Kanji1 + &H80) Then
                                                             WriteByte(SW_OUT, Addr, X, Kanji1, X + &H80, Kanji1 + &H80)
@@ -1285,7 +1286,7 @@ Module mod字幕抽出
                                         ' Before this, the spare trailing slot left by WriteCSIデータ
                                         ' is dropped. Only digits and ";" were collected, so the
                                         ' text is plain ASCII.
-                                        ACPS_A_Buf = Encoding.GetEncoding(51932).GetString(CSIデータ)
+                                        ACPS_A_Buf = Encoding.GetEncoding(文字コード.EUC).GetString(CSIデータ)
                                         sCSI_Buf = Split(ACPS_A_Buf, ";")
                                         ' With fewer than two fields, nothing is written and the
                                         ' stored position stays as it was.
@@ -1366,7 +1367,7 @@ Module mod字幕抽出
             ReDim Preserve 字幕データ(Len字幕データ - 1)
             ' The buffer always holds EUC-JP bytes (code page 51932); SW_OUT re-encodes the text
             ' into n出力コード when writing.
-            ReturnString = System.Text.Encoding.GetEncoding(51932).GetString(字幕データ)
+            ReturnString = System.Text.Encoding.GetEncoding(文字コード.EUC).GetString(字幕データ)
             ReturnString = ReplaceARIBGaiji(ReturnString)
 
             If bふりがな And b連続ふりがな改行抑止 Then
@@ -1551,7 +1552,7 @@ Module mod字幕抽出
 
         Ret = Write字幕データ(WX)
         bytArr(0) = WX
-        sBuf = Encoding.GetEncoding(51932).GetString(bytArr)
+        sBuf = Encoding.GetEncoding(文字コード.EUC).GetString(bytArr)
 
         WriteLog(I, RX1, , WX, , sBuf)
         If Ret Then LenO += 1
@@ -1600,12 +1601,12 @@ Module mod字幕抽出
             bytArr(1) = WX2
         End If
 
-        sBuf = Encoding.GetEncoding(51932).GetString(bytArr)
+        sBuf = Encoding.GetEncoding(文字コード.EUC).GetString(bytArr)
         ' With b中型半角, medium-size text is narrowed and written through WriteString instead.
         If b中型半角 And _
            SZ = 文字サイズ.中型 Then
             sBuf = StrConv(sBuf, VbStrConv.Narrow)
-            bytArr = Encoding.GetEncoding(51932).GetBytes(sBuf)
+            bytArr = Encoding.GetEncoding(文字コード.EUC).GetBytes(sBuf)
             WriteString(I, RX1, 0, sBuf, True)
             Exit Sub
         End If
@@ -1652,11 +1653,11 @@ Module mod字幕抽出
 
         bytArr(0) = WX1
         bytArr(1) = WX2
-        sBuf = Encoding.GetEncoding(51932).GetString(bytArr)
+        sBuf = Encoding.GetEncoding(文字コード.EUC).GetString(bytArr)
         If b中型半角 And _
            SZ = 文字サイズ.中型 Then
             sBuf = StrConv(sBuf, VbStrConv.Narrow)
-            bytArr = Encoding.GetEncoding(51932).GetBytes(sBuf)
+            bytArr = Encoding.GetEncoding(文字コード.EUC).GetBytes(sBuf)
             WriteString(I, RX1, 0, sBuf, True)
             Exit Sub
         End If
@@ -1689,11 +1690,11 @@ Module mod字幕抽出
 
         For nPos = 1 To Len(sText)
             sBuf = Mid(sText, nPos, 1)
-            bytArr = Encoding.GetEncoding(51932).GetBytes(sBuf)
+            bytArr = Encoding.GetEncoding(文字コード.EUC).GetBytes(sBuf)
             ' A lone CR LF is dropped when the buffer already ends in one.
             If Len(sText) = 2 Then
                 If bytArr(0) = &HD And _
-                    (Encoding.GetEncoding(51932).GetBytes(Mid(sText, 2, 1))(0)) = &HA Then
+                    (Encoding.GetEncoding(文字コード.EUC).GetBytes(Mid(sText, 2, 1))(0)) = &HA Then
                     Dim LenBuf As Int64
                     LenBuf = Len字幕データ改行
                     If LenBuf >= 2 Then
@@ -1706,9 +1707,9 @@ Module mod字幕抽出
                     End If
                 End If
             ElseIf Len(sText) = 4 Then
-                Dim B1 As Byte = Encoding.GetEncoding(51932).GetBytes(Mid(sText, 2, 1))(0)
-                Dim B2 As Byte = Encoding.GetEncoding(51932).GetBytes(Mid(sText, 3, 1))(0)
-                Dim B3 As Byte = Encoding.GetEncoding(51932).GetBytes(Mid(sText, 4, 1))(0)
+                Dim B1 As Byte = Encoding.GetEncoding(文字コード.EUC).GetBytes(Mid(sText, 2, 1))(0)
+                Dim B2 As Byte = Encoding.GetEncoding(文字コード.EUC).GetBytes(Mid(sText, 3, 1))(0)
+                Dim B3 As Byte = Encoding.GetEncoding(文字コード.EUC).GetBytes(Mid(sText, 4, 1))(0)
 
                 ' A four-character CR LF CR LF is dropped when the buffer already ends in two
                 ' breaks. The test repeats at the third character, so a buffer ending in one break
@@ -1768,20 +1769,20 @@ Module mod字幕抽出
         If Not bARIB外字出力 Then
             WriteLog(I, X1, X2, , , "")
         Else
-            Dim nn As Int32
+            Dim nCode As Int32
             Dim sBuf As String
 
             ' The row and cell come from the GR bytes. For example, 0xFA 0xA1 gives 90 * 100 + 1 =
             ' 9001, which is stored at uARIB(1) and written as "[外9001]".
-            nn = ((X1 - &HA0) * 100 + X2 - &HA0)
-            Dim TT As ARIB = uARIB(nn - 9000)
+            nCode = ((X1 - &HA0) * 100 + X2 - &HA0)
+            Dim uGaiji As ARIB = uARIB(nCode - 9000)
             ' Used is set before Output is tested, so an entry is marked even when it is only
             ' logged.
-            uARIB(nn - 9000).Used = True
-            If Not TT.Output Then
+            uARIB(nCode - 9000).Used = True
+            If Not uGaiji.Output Then
                 WriteLog(I, RX1, RX2, , , "")
             Else
-                sBuf = "[外" & nn & "]"
+                sBuf = "[外" & nCode & "]"
                 WriteString(I, RX1, RX2, sBuf)
             End If
         End If
@@ -1851,7 +1852,7 @@ Module mod字幕抽出
 
     ''' <summary>
     ''' Flushes collected furigana when text leaves small size, then records the new size. SZ_WK
-    ''' changes only here, so it keeps the last size even after 538 resets SZ for a new unit.
+    ''' changes only here, so it keeps the last size even after 字幕抽出 resets SZ for a new unit.
     ''' </summary>
     Public Sub SetSize(ByVal bw As StreamWriter, ByVal A As Int32, ByVal X As Byte, ByVal SZ_NEW As 文字サイズ, _
                         Optional ByVal X2 As Byte = &H0)
@@ -1879,7 +1880,7 @@ Module mod字幕抽出
                     ' zero.
                     If nふりがな_Len > 0 Then
                         bふりがな出現 = False
-                        Dim sふりがな As String = Encoding.GetEncoding(51932).GetString(ふりがなデータ)
+                        Dim sふりがな As String = Encoding.GetEncoding(文字コード.EUC).GetString(ふりがなデータ)
                         sふりがな = Replace(sふりがな, vbNullChar, "")
                         ReDim ふりがなデータ(0)
                         Dim sBuf As String = Replace(Trim(sふりがな), vbCrLf, "")
@@ -2134,7 +2135,7 @@ Module mod字幕抽出
 
             If bカスタムカラー Then
                 ' With custom colours, sCol indexes 0 to 7 follow the codes 0x80 to 0x87. sCol(7)
-                ' and sCol(8) also colour the page at 489, and sCol(9) and sCol(10) the highlight
+                ' and sCol(8) also colour the page in the HTML header, and sCol(9) and sCol(10) the highlight
                 ' in SetHLCText. Callers pass only 0x80 to 0x87, which the default Select covers
                 ' fully.
                 sColor = sCol(X Mod &H80)
