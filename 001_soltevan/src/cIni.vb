@@ -119,16 +119,13 @@ Public Class cIni
 		Dim getString As String
 		Dim i As Integer, z As Integer
 		Dim sp As String()
-		Dim Max As Integer
-		Dim Max1 As Integer
 		' The result holds "key=value" entries, each ending in a null, as UTF-16 (2 bytes per
 		' character). The buffer size and retcode are counts of characters.
 		retcode = GetPrivateProfileSection(lpszSection, SettingsBuff, Convert.ToUInt32(SettingsBuff.Length / 2), m_strIniFileName)
-		For i = 0 To CInt(retcode.ToString) * 2 - 1 Step 2
+		For i = 0 To CInt(retcode) * 2 - 1 Step 2
 			ReDim Preserve ByteArray(z + 1)
 			' Each UTF-16 null becomes a tab. Example: "a=1\0b=2\0" becomes "a=1\tb=2\t".
 			If SettingsBuff(i) = 0 And SettingsBuff(i + 1) = 0 Then
-				ByteArray(z) = 0
 				ByteArray(z) = 9
 			Else
 				ByteArray(z) = SettingsBuff(i)
@@ -142,11 +139,9 @@ Public Class cIni
 
 		getString = System.Text.Encoding.Unicode.GetString(ByteArray)
 		sp = getString.Split(New Char() {ControlChars.Tab})
-		Max = UBound(sp)
-		Max1 = Max - 1
 		' Drops the empty string left after the final tab. The items are whole "key=value"
 		' strings, not keys alone.
-		ReDim Preserve sp(Max1)
+		ReDim Preserve sp(UBound(sp) - 1)
 		Return sp
 	End Function
 

@@ -70,7 +70,7 @@ Public Class clsPLAYLIST取得
 
 
 	'=================================================================
-	'pcp.pcpファイルの情報取得
+	'PLAYLISTファイルの録画情報取得
 	'=================================================================
 	Public Function 番組録画情報取得(sInFile As String) As 番組
 		' Reads 10 bytes at offset 50, one byte per pair of digits. Example: bytes 0x21, 0x05,
@@ -80,7 +80,6 @@ Public Class clsPLAYLIST取得
 		Dim ConvertNumber(9) As String 'Keysに入れる数値を一旦格納
 		Dim i As Integer
 		Dim p情報 As New 番組
-		Dim ie As 番組
 		Dim r As New IO.FileStream(sInFile,
 								   IO.FileMode.Open,
 								   IO.FileAccess.Read,
@@ -112,14 +111,12 @@ Public Class clsPLAYLIST取得
 	Public Function PlayItem取得(sInFile As String) As String()
 		Dim Item() As Byte     'Byte取得場所
 		Dim ItemChar As String 'Byte取得場所のByte->文字へ格納
-		Dim Point_Key As Integer 'KeysのPointer
-		Dim AA As Integer       '件数
-		Dim BB As Integer       '件数
-		Dim CC As Integer
+		Dim nCount As Integer       '件数
+		Dim nPos As Integer       'ブロック内の位置
+		Dim nRead As Integer
 		Dim Length As Integer   '取得件数
 		Dim m As Integer        '配列数計算
-		Dim ArrPos() As String 'keysに入れる値を一旦格納
-		Dim μpizza(0) As String 'キーを格納
+		Dim aPlayItem(0) As String 'キーを格納
 		Dim c1 As New Collections.ArrayList
 		Dim nBlock As Long      'ブロック長
 		Dim nData As Integer    '取得済みバイト数
@@ -132,15 +129,15 @@ Public Class clsPLAYLIST取得
 		If r.Length = 0 Then
 			MsgBox("PLAYLISTファイルが0バイトです。" & vbCrLf & vbCrLf & sInFile, MsgBoxStyle.Exclamation)
 			r.Close()
-			Return μpizza
+			Return aPlayItem
 		End If
 		If b強制終了 Then End
 		r.Position = 8
 		Length = 4
 		ReDim Item(Length)
-		CC = r.Read(Item, 0, Length)
+		nRead = r.Read(Item, 0, Length)
 
-		If CC < Length Then r.Close() : Return μpizza
+		If nRead < Length Then r.Close() : Return aPlayItem
 
 		' Offset 8 holds a 4-byte big-endian pointer to the play-item block. Example: 00 00 01 2C
 		' moves to position 300.
@@ -150,70 +147,70 @@ Public Class clsPLAYLIST取得
 
 		ReDim Item(Length)
 
-		CC = r.Read(Item, 0, Length)
-		If CC < Length Then r.Close() : Return μpizza
+		nRead = r.Read(Item, 0, Length)
+		If nRead < Length Then r.Close() : Return aPlayItem
 
 		nBlock = ((CLng(Item(0)) * 256 + Item(1)) * 256 + Item(2)) * 256 + Item(3)
 
-		If nBlock = 0 Then r.Close() : Return μpizza
+		If nBlock = 0 Then r.Close() : Return aPlayItem
 		' The block length must fit in what is left of the file, so a corrupt length cannot
 		' allocate past the end.
-		If nBlock > r.Length - r.Position Then r.Close() : Return μpizza
+		If nBlock > r.Length - r.Position Then r.Close() : Return aPlayItem
 
 		Length = CInt(nBlock)
 
 		ReDim Item(Length)
-		CC = r.Read(Item, 0, Length)
-		If CC < Length Then r.Close() : Return μpizza
+		nRead = r.Read(Item, 0, Length)
+		If nRead < Length Then r.Close() : Return aPlayItem
 
 		nData = Length
-		If nData < 4 Then r.Close() : Return μpizza
+		If nData < 4 Then r.Close() : Return aPlayItem
 		r.Close()
 
 
 		' Bytes 2-3 of the block hold the item count, and entries start at byte 6.
-		AA = Item(2) * 256 + Item(3)
+		nCount = Item(2) * 256 + Item(3)
 
 		' Entry m goes into slot m. Slot 0 is never filled, and the result keeps that empty first
 		' element.
-		ReDim μpizza(AA)
+		ReDim aPlayItem(nCount)
 
-		BB = 6 'Array_原点 + Array_項目
+		nPos = 6 'Array_原点 + Array_項目
 
-		For m = 1 To AA
+		For m = 1 To nCount
 
 			' Needs the 2-byte length plus 5 name bytes inside the block, otherwise the remaining
 			' slots stay Nothing.
-			If BB + 7 > nData Then Exit For
+			If nPos + 7 > nData Then Exit For
 
 			' The entry length counts the bytes after its own length field, so the next entry
 			' begins 2 + Length bytes further on.
-			Length = Item(BB) * 256 + Item(BB + 1)
-			BB = BB + 2
+			Length = Item(nPos) * 256 + Item(nPos + 1)
+			nPos = nPos + 2
 
 			For j As Int32 = 0 To 4
-				ItemChar = Chr(Item(BB + j))
-				μpizza(m) = μpizza(m) & ItemChar
+				ItemChar = Chr(Item(nPos + j))
+				aPlayItem(m) = aPlayItem(m) & ItemChar
 			Next
 
-			BB = BB + Length
+			nPos = nPos + Length
 
 		Next
 
 		' Seeding the list with Nothing keeps the empty slot 0 in the result. Duplicate names are
 		' kept only once, in first-seen order.
 		c1.Add(Nothing)
-		For m = 1 To AA
+		For m = 1 To nCount
 			duplicated = False
 			For Each it As Object In c1
-				If it = μpizza(m) Then duplicated = True
+				If it = aPlayItem(m) Then duplicated = True
 			Next
-			If duplicated = False Then c1.Add(μpizza(m))
+			If duplicated = False Then c1.Add(aPlayItem(m))
 		Next
 
-		μpizza = DirectCast(c1.ToArray(System.Type.GetType("System.String")), String())
+		aPlayItem = DirectCast(c1.ToArray(GetType(String)), String())
 
-		Return μpizza
+		Return aPlayItem
 
 	End Function
 
@@ -296,9 +293,7 @@ Public Class clsPLAYLIST取得
 			' when b連続取得 is set.
 			Reset呼び出し制御()
 
-			Dim Ret As String = GetText(IBD, 0, Kazu)
-
-			Return Ret
+			Return GetText(IBD, 0, Kazu)
 		Else
 			fsIn.Close()
 			Return Nothing
@@ -631,11 +626,11 @@ Public Class clsPLAYLIST取得
 			' GetText2.
 			ReDim Preserve 番組情報(UBound(番組情報))
 			' Code page 51932 is EUC-JP.
-			Ret = System.Text.Encoding.GetEncoding(51932).GetString(番組情報)
+			Ret = System.Text.Encoding.GetEncoding(文字コード.EUC).GetString(番組情報)
 		Else
 			' Drops the spare slot that Write番組情報 always keeps at the end.
 			ReDim Preserve 番組情報(UBound(番組情報) - 1)
-			Ret = System.Text.Encoding.GetEncoding(51932).GetString(番組情報)
+			Ret = System.Text.Encoding.GetEncoding(文字コード.EUC).GetString(番組情報)
 			Ret = ReplaceARIBGaiji(Ret)
 		End If
 		Return Ret
@@ -649,7 +644,7 @@ Public Class clsPLAYLIST取得
 
 
 		Dim Ret As String
-		Ret = System.Text.Encoding.GetEncoding(51932).GetString(番組情報)
+		Ret = System.Text.Encoding.GetEncoding(文字コード.EUC).GetString(番組情報)
 
 		Return ReplaceARIBGaiji(Ret)
 
@@ -665,8 +660,6 @@ Public Class clsPLAYLIST取得
 	'=================================================================
 	Private Sub WriteByte(I As Integer, RX As Byte, WX As Byte)
 
-		Dim ByteArray(1) As Byte
-
 		Write番組情報(WX)
 	End Sub
 
@@ -675,16 +668,8 @@ Public Class clsPLAYLIST取得
 	'=================================================================
 	Private Sub WriteByte(I As Integer, RX As Byte, WX As Byte, WX2 As Byte)
 
-		Dim ByteArray(1) As Byte
-
 		Kanji1 = 0
 
-		ByteArray(0) = WX
-		If WX = 13 And WX2 = 10 Then
-			ByteArray(0) = 0
-		Else
-			ByteArray(1) = WX2
-		End If
 		Write番組情報(WX)
 		Write番組情報(WX2)
 	End Sub
@@ -694,13 +679,8 @@ Public Class clsPLAYLIST取得
 	'=================================================================
 	Private Sub WriteByte(I As Integer, RX1 As Byte, RX2 As Byte, WX1 As Byte, WX2 As Byte)
 
-		Dim ByteArray(1) As Byte
-
-		Dim a As Boolean = Write番組情報(WX1)
-		Dim b As Boolean = Write番組情報(WX2)
-
-		ByteArray(0) = WX1
-		ByteArray(1) = WX2
+		Write番組情報(WX1)
+		Write番組情報(WX2)
 
 	End Sub
 
@@ -806,21 +786,20 @@ Public Class clsPLAYLIST取得
 
 		Dim n As Integer
 		Dim c As String
-		Dim a() As Byte = New Byte(1) {0, 0}
-		Dim bResult_Write As Boolean
+		Dim a() As Byte
 		For n = 1 To Len(sText)
 
 			c = Mid(sText, n, 1)
 
 			' Each character becomes 1 or 2 EUC-JP bytes. Three-byte sequences are not appended.
-			a = System.Text.Encoding.GetEncoding(51932).GetBytes(c)
+			a = System.Text.Encoding.GetEncoding(文字コード.EUC).GetBytes(c)
 
 			Select Case UBound(a)
 				Case 0
-					bResult_Write = Write番組情報(a(0))
+					Write番組情報(a(0))
 				Case 1
-					bResult_Write = Write番組情報(a(0))
-					bResult_Write = Write番組情報(a(1))
+					Write番組情報(a(0))
+					Write番組情報(a(1))
 				Case Else
 			End Select
 		Next

@@ -127,7 +127,7 @@ Friend Module modFile
     ''' </summary>
     Public Function SaveCsvFile(ByVal DataGrid1 As System.Windows.Forms.DataGrid, ByVal sFile As String) As Boolean
         Dim objDt As System.Data.DataTable
-        Dim stReader As StreamWriter
+        Dim stWriter As StreamWriter
 
         Dim recordData As String
         Dim fieldData As String
@@ -139,14 +139,12 @@ Friend Module modFile
             SaveCsvFile = False
             objDt = CType(DataGrid1.DataSource, System.Data.DataTable)
 
-            Dim sPath As String = sFile
             encod = System.Text.Encoding.GetEncoding("Shift_JIS")
-            stReader = New StreamWriter(sPath, False, encod)
+            stWriter = New StreamWriter(sFile, False, encod)
 
             endPosition = objDt.Columns.Count
 
             Dim columnCount As Integer
-            columnCount = 0
 
             For columnCount = 0 To endPosition - 2
                 fieldData = objDt.Columns(columnCount).Caption
@@ -169,15 +167,15 @@ Friend Module modFile
 
                 End If
 
-                stReader.Write(fieldData)
+                stWriter.Write(fieldData)
 
                 ' No comma follows the last written column.
                 If endPosition - 2 > columnCount Then
-                    stReader.Write(","c)
+                    stWriter.Write(","c)
                 End If
             Next
 
-            stReader.Write(ControlChars.CrLf)
+            stWriter.Write(ControlChars.CrLf)
 
             Dim recordCount As Integer
             ' Rows come from DefaultView, so the current sort and filter decide which rows are
@@ -204,16 +202,16 @@ Friend Module modFile
 
                         recordData = """" & recordData & """"
                     End If
-                    stReader.Write(recordData)
+                    stWriter.Write(recordData)
 
                     If endPosition - 2 > columnCount Then
-                        stReader.Write(","c)
+                        stWriter.Write(","c)
                     End If
                 Next
-                stReader.Write(ControlChars.CrLf)
+                stWriter.Write(ControlChars.CrLf)
             Next
 
-            stReader.Close()
+            stWriter.Close()
             SaveCsvFile = True
         Catch ex As Exception
             MsgBox(ex.ToString, MsgBoxStyle.Critical)
@@ -244,7 +242,7 @@ Friend Module modFile
                 LoadCsvFile = Nothing
                 Exit Function
             End If
-            Dim csvText As String = System.Text.Encoding.GetEncoding(932).GetString(byteData)
+            Dim csvText As String = System.Text.Encoding.GetEncoding(文字コード.シフトJIS).GetString(byteData)
             reader.Close()
             LoadCsvFile = CsvToArrayList1(csvText)
 

@@ -39,7 +39,7 @@ Module modTS
         If Not TSファイル解析(sInFile, st詳細.SIZE, nPID) Then Return st詳細
 
         Dim BA() As Byte
-        Dim bPLAYLIST, bDETAIL, bSERVICE, bEVENT As Boolean
+        Dim b放送局取得, b番組内容取得, b詳細情報取得, b録画日時取得 As Boolean
         Dim lenBA As Integer
         Dim st詳細取 As clsPLAYLIST取得.番組
 
@@ -79,15 +79,15 @@ Module modTS
         ReDim BA項目記述(-1)
 
         If bAllGet Then
-            bPLAYLIST = True
-            bDETAIL = True
-            bSERVICE = True
-            bEVENT = True
+            b放送局取得 = True
+            b番組内容取得 = True
+            b詳細情報取得 = True
+            b録画日時取得 = True
         Else
-            bPLAYLIST = bStreamInfo(0)
-            bDETAIL = bStreamInfo(1) Or bStreamInfo(12)
-            bSERVICE = bStreamInfo(13)
-            bEVENT = bStreamInfo(2) Or bStreamInfo(3) Or bStreamInfo(4) Or bStreamInfo(5)
+            b放送局取得 = bStreamInfo(列.放送局)
+            b番組内容取得 = bStreamInfo(列.番組名) Or bStreamInfo(列.番組内容)
+            b詳細情報取得 = bStreamInfo(列.詳細情報)
+            b録画日時取得 = bStreamInfo(列.録画日) Or bStreamInfo(列.曜日) Or bStreamInfo(列.録画時刻) Or bStreamInfo(列.録画時間)
         End If
 
         Do While nIndex < lenBA - 1
@@ -101,7 +101,7 @@ Module modTS
             Select Case nDescTag
                 '48:サービス記述子
                 Case &H48
-                    If bPLAYLIST Then
+                    If b放送局取得 Then
                         o番組情報.Reset呼び出し制御()
                         BA = CopyByteArray(ByteArraySIT, nIndex, nSize)
                         st詳細取 = Get48(BA, nSize)
@@ -110,7 +110,7 @@ Module modTS
 
                 '4D:短形式イベント記述子
                 Case &H4D
-                    If bDETAIL Then
+                    If b番組内容取得 Then
                         o番組情報.Reset呼び出し制御()
                         BA = CopyByteArray(ByteArraySIT, nIndex, nSize)
                         st詳細取 = Get4D(BA, nSize)
@@ -120,14 +120,14 @@ Module modTS
 
                 '4E:拡張形式イベント記述子
                 Case &H4E
-                    If bSERVICE Then
+                    If b詳細情報取得 Then
                         BA = CopyByteArray(ByteArraySIT, nIndex, nSize)
                         sText = Get4E(BA, nSize)
                     End If
 
                 'C3:パーシャルTSタイム記述子
                 Case &HC3
-                    If bEVENT Then
+                    If b録画日時取得 Then
                         o番組情報.Reset呼び出し制御()
                         BA = CopyByteArray(ByteArraySIT, nIndex, nSize)
                         st詳細取 = GetC3(BA)
@@ -174,7 +174,7 @@ Module modTS
 
         Dim nDescTag, nSize As Integer
 
-        nIndex = PID_NIT
+        nIndex = 16
 
         Do While nIndex < lenBA - 1
             ReDim Preserve SRV(SRV.Length)
@@ -412,7 +412,7 @@ Module modTS
         Dim nLoopCnt, nAdaptSize, nAf As Integer
         Dim headNID, headServiceID As Byte
         Dim bSIT, bEIT, bSID, bPLA, bPA4, bEOF, bF47, bNIT As Boolean
-        Dim nSDTFound, nNITFound, bSTATUS, bPack As Boolean
+        Dim bSDTFound, bNITFound, bSTATUS, bPack As Boolean
         Dim BA_Selected() As Byte
         Dim brSTR As System.IO.FileStream = _
             New System.IO.FileStream(sInFile, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
@@ -426,7 +426,7 @@ Module modTS
         Dim BA(4), BAwk(), BAwk1() As Byte
         Dim lenBA, nRead, nLen, nLen1, nPosTop, lLoop, nPos, numP, nWk As Integer
         Dim lPosTop As Long
-        Dim ilevel7, ilevel0a, ilevel09 As Byte
+        Dim bt0, bt1, bt2 As Byte
         Dim HeadType As Byte = 0
         Dim nQ, nLencnt, lenBAx, nAdd As Integer
 
@@ -457,7 +457,7 @@ Module modTS
                 lLoop = 0 : nLen = 0 : nPosTop = 0 : nPos = 0
 
                 bPack = False : bSIT = False : bEIT = False : bNIT = False : bPLA = False : bSID = False
-                bPA4 = False : bEOF = False : nSDTFound = False : nNITFound = False : bSTATUS = False : bF47 = False
+                bPA4 = False : bEOF = False : bSDTFound = False : bNITFound = False : bSTATUS = False : bF47 = False
 
                 alPacket = New ArrayList
                 numP = 256
@@ -474,9 +474,9 @@ Module modTS
 
                             nPosTop = nBytes * lLoop + nSyncCol
 
-                            ilevel7 = BA(nPosTop) : ilevel0a = BA(nPosTop + 1) : ilevel09 = BA(nPosTop + 2)
-                            If ilevel7 = &H47 And ilevel0a Mod &H20 = HeadType Then
-                                Select Case ilevel09
+                            bt0 = BA(nPosTop) : bt1 = BA(nPosTop + 1) : bt2 = BA(nPosTop + 2)
+                            If bt0 = &H47 And bt1 Mod &H20 = HeadType Then
+                                Select Case bt2
                                     Case PID_SIT
                                         If bEIT = False Then
                                             bSIT = True : bPack = True
@@ -487,10 +487,10 @@ Module modTS
                                             bEIT = True : bPack = True
 
 
-                                            If nSDTFound = False Then
+                                            If bSDTFound = False Then
                                                 '放送局情報を取得し、NID/ServiceID取得
                                                 GetSDT(brSTR, lPosTop)
-                                                nSDTFound = True
+                                                bSDTFound = True
                                                 SDT番組情報取得()
                                                 '読み込むストリームの指定
                                                 nWk = SRV(1).service_id
@@ -501,10 +501,10 @@ Module modTS
                                         End If
 
                                     Case PID_SDT
-                                        If nSDTFound = False Then
+                                        If bSDTFound = False Then
                                             If BA(nPosTop + 5) = &H42 Then
                                                 Array.Copy(BA, nPosTop, ByteArraySDT, 0, 188)
-                                                nSDTFound = True
+                                                bSDTFound = True
                                                 SDT番組情報取得()
                                                 '読み込むストリームの指定
                                                 nWk = SRV(1).service_id
@@ -515,10 +515,10 @@ Module modTS
 
                                     Case PID_NIT
                                         bNIT = True
-                                        If nNITFound = False Then
+                                        If bNITFound = False Then
                                             If BA(nPosTop + 5) = &H40 Then
                                                 Array.Copy(BA, nPosTop, ByteArrayNIT, 0, 188)
-                                                nNITFound = True
+                                                bNITFound = True
                                             End If
                                         End If
 
@@ -527,7 +527,7 @@ Module modTS
                                 '格納するパケットの識別
                                 If bPack = True Then
 
-                                    If ilevel0a >= &H40 Then
+                                    If bt1 >= &H40 Then
 
                                         If bPLA = True Then
                                             If bSIT = True Then GoTo End_At_Reversal
@@ -684,7 +684,7 @@ labQResult_ERROR:
         Dim BA(nBytes * BUF) As Byte
         Dim lLoop, nBufMax, nBufCount, lPos As Integer
         Dim l As Long
-        Dim ilevel7, ilevel0a, ilevel09 As Byte
+        Dim bt0, bt1, bt2 As Byte
         Dim nRead, numP As Integer
 
         lLoop = 0 : nBufMax = 0 : lPos = 0
@@ -702,9 +702,9 @@ labQResult_ERROR:
                     'Array位置調整
                     lPos = (nBytes * lLoop) + nSyncCol
                     'Array内容取得
-                    ilevel7 = BA(lPos) : ilevel0a = BA(lPos + 1) : ilevel09 = BA(lPos + 2)
-                    If ilevel7 = &H47 And ilevel0a Mod &H20 = 0 And _
-                       ilevel09 Mod &H20 = PID_SDT AndAlso _
+                    bt0 = BA(lPos) : bt1 = BA(lPos + 1) : bt2 = BA(lPos + 2)
+                    If bt0 = &H47 And bt1 Mod &H20 = 0 And _
+                       bt2 Mod &H20 = PID_SDT AndAlso _
                        BA(lPos + 5) = &H42 Then
                         Array.Copy(BA, lPos, ByteArraySDT, 0, 188)
                         GoTo レコードループ脱出
@@ -728,7 +728,7 @@ labQResult_ERROR:
         Dim BA(nBytes * BUF) As Byte
         Dim lLoop, nBufMax, nBufCount, lPos As Integer
         Dim l As Long
-        Dim ilevel7, ilevel0a, ilevel09 As Byte
+        Dim bt0, bt1, bt2 As Byte
         Dim nRead, numP As Integer
 
         lLoop = 0 : nBufMax = 0 : lPos = 0
@@ -746,9 +746,9 @@ labQResult_ERROR:
                     'Array位置調整
                     lPos = (nBytes * lLoop) + nSyncCol
                     'Array内容取得
-                    ilevel7 = BA(lPos) : ilevel0a = BA(lPos + 1) : ilevel09 = BA(lPos + 2)
-                    If ilevel7 = &H47 And ilevel0a Mod &H20 = 0 And _
-                       ilevel09 Mod &H20 = PID_NIT AndAlso _
+                    bt0 = BA(lPos) : bt1 = BA(lPos + 1) : bt2 = BA(lPos + 2)
+                    If bt0 = &H47 And bt1 Mod &H20 = 0 And _
+                       bt2 Mod &H20 = PID_NIT AndAlso _
                        BA(lPos + 5) = &H40 Then
                         Array.Copy(BA, lPos, ByteArrayNIT, 0, 188)
                         GoTo レコードループ脱出
