@@ -27,7 +27,7 @@ Public Class frmARIBGaiji
 
         ' Row i holds code 9000 + i, so index 0 is 9000 and 494 is 9494; saving relies on this
         ' order matching uARIB.
-        For i = 0 To 494
+        For i = 0 To ARIB_MAX
             DataTable1.Rows.Add( _
                 New Object() {CStr(9000 + i), uARIB(i).Text, uARIB(i).Output, uARIB(i).Used})
             If uARIB(i).Used Then bUsed = True
@@ -81,7 +81,7 @@ Public Class frmARIBGaiji
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim i As Integer
 
-        For i = 0 To 494
+        For i = 0 To ARIB_MAX
             ' Rows(i) is table order, not the filtered view, so hidden rows are saved too. The 使用
             ' column is not written back.
             uARIB(i).Text = DataTable1.Rows(i).Item(1)

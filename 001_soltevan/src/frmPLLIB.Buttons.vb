@@ -50,15 +50,15 @@ Partial Public Class frmPLLIB
 
 #Region "Form_Load"
     Private Sub frmPLLIB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim WorkOnMe As Windows.Forms.Control
+        Dim ctl As Windows.Forms.Control
         Dim i, L, T, H, W As Integer
         ' Loops that run 0 To c cover every column except the table's last one.
         Dim c As Integer = DataTable1.Columns.Count - 2
 
         btn = New Windows.Forms.Control() {btnFolder, btnOpen, btnPgm, btnExp, btnFilter, btnFilterCancel, btnAllSelect, btnDelete, btnListOpen, btnListSave, chkAllowEdit, btnEnd}
         For i = 0 To btn.Length - 1
-            WorkOnMe = btn(i)
-            ToolTipPL.SetToolTip(WorkOnMe, WorkOnMe.Text)
+            ctl = btn(i)
+            ToolTipPL.SetToolTip(ctl, ctl.Text)
         Next
 
         Try
@@ -66,7 +66,7 @@ Partial Public Class frmPLLIB
 
             'カラム幅
             oIni.Section = "カラム幅"
-            For i = 0 To 17
+            For i = 0 To COL_NUM
                 ' sColName is filled here for columns 0 to 17 and serves as the INI key in every
                 ' later section, so this loop must run before them. SetColumnWidth and
                 ' AutoSizeColumnWidth also read it to restore a blanked header.
@@ -91,9 +91,9 @@ Partial Public Class frmPLLIB
                 b字幕 = True
             Else
                 b字幕 = False
-                SetColumnWidth(Me.dgrPLLIB, 9, 0)          '字幕
-                SetColumnWidth(Me.dgrPLLIB, 10, 0)         '字幕(拡張子)
-                SetColumnWidth(Me.dgrPLLIB, 11, 0)         '字幕サイズ
+                SetColumnWidth(Me.dgrPLLIB, 列.字幕ファイル, 0)
+                SetColumnWidth(Me.dgrPLLIB, 列.中間ファイル, 0)
+                SetColumnWidth(Me.dgrPLLIB, 列.ログファイル, 0)
             End If
 
             Dim mnuCol As ContextMenu = Me.cmnCol
@@ -305,7 +305,7 @@ Partial Public Class frmPLLIB
 
 #End Region
 
-#Region "btnOpen_Cick"
+#Region "btnOpen_Click"
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemOpen.Click, btnOpen.Click, mniOpen.Click
         Call OpenStream()
     End Sub
@@ -369,13 +369,13 @@ Partial Public Class frmPLLIB
         c = dgrPLLIB.CurrentCell.ColumnNumber
         Select Case c
             ' Columns 7 to 11 hold file paths; an empty one falls back to column 7.
-            Case 7, 8, 9, 10, 11
+            Case 列.STREAM, 列.PLAYLIST, 列.字幕ファイル, 列.中間ファイル, 列.ログファイル
                 GetCurrentFileName = dgrPLLIB.Item(r, c)
                 If GetCurrentFileName = "" Then
-                    GetCurrentFileName = dgrPLLIB.Item(r, 7)
+                    GetCurrentFileName = dgrPLLIB.Item(r, 列.STREAM)
                 End If
             Case Else
-                GetCurrentFileName = dgrPLLIB.Item(r, 7)
+                GetCurrentFileName = dgrPLLIB.Item(r, 列.STREAM)
         End Select
     End Function
 
@@ -405,14 +405,14 @@ Partial Public Class frmPLLIB
         Move番組情報()
 
         If Not btn Is Nothing Then
-            Dim WorkOnMe As Windows.Forms.Control
+            Dim ctl As Windows.Forms.Control
             Dim i, w As Integer
             ' The controls share the width equally. Example: width 1200 and 12 controls give 1200
             ' / 12 - 1 = 99 each.
             w = Me.Width / btn.Length - 1
             For i = 0 To btn.Length - 1
-                WorkOnMe = btn(i)
-                WorkOnMe.SetBounds(i * w, WorkOnMe.Top, w, WorkOnMe.Height)
+                ctl = btn(i)
+                ctl.SetBounds(i * w, ctl.Top, w, ctl.Height)
             Next
         End If
 
@@ -432,10 +432,10 @@ Partial Public Class frmPLLIB
 
     Private Sub AutoSizeCols()
         Dim i As Integer
-        For i = 0 To 17
+        For i = 0 To COL_NUM
             ' Subtitle columns 9 to 11 are auto-sized only when b字幕 is set; hidden columns are
             ' never auto-sized.
-            If i < 9 Or i > 11 Or b字幕 Then
+            If i < 列.字幕ファイル Or i > 列.ログファイル Or b字幕 Then
                 If bColHide(i) = False And bAutoSize(i) Then
                     AutoSizeColumnWidth(Me.dgrPLLIB, i)
                 End If
@@ -489,21 +489,19 @@ Partial Public Class frmPLLIB
     Private Sub btnFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemFilter.Click, btnFilter.Click, mniFilter.Click
         Dim CT As DataGridTableStyle
         Dim colNo As Integer
-        Dim c As Integer
         Dim r As Integer = dgrPLLIB.CurrentRowIndex
         If r < 0 Then
             Exit Sub
         End If
-        c = dgrPLLIB.CurrentCell.ColumnNumber
         Dim TextB As DataGridTextBoxColumn
-        Dim TextBox As TextBox
+        Dim tb As TextBox
         Dim sKey As String
 
         CT = dgrPLLIB.TableStyles(0)
         colNo = dgrPLLIB.CurrentCell.ColumnNumber
         TextB = CT.GridColumnStyles(colNo)
-        TextBox = TextB.TextBox
-        sKey = TextBox.SelectedText
+        tb = TextB.TextBox
+        sKey = tb.SelectedText
         ' In VB an empty string equals Nothing, so nothing happens when no text is selected in the
         ' cell.
         If sKey = Nothing Then Exit Sub

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 Partial Public Class frmPLLIB
 	Inherits System.Windows.Forms.Form
-#Region "ñÅÉÅjÉÖÅ["
+#Region "メニュー"
 	Private components As System.ComponentModel.IContainer
 	Friend WithEvents dsPLLIB As System.Data.DataSet
 	Friend WithEvents DataColumn3 As System.Data.DataColumn
@@ -102,5 +102,5 @@ Partial Public Class frmPLLIB
 	Friend WithEvents MenuItem17 As System.Windows.Forms.MenuItem
     Friend WithEvents Process1 As System.Diagnostics.Process
     Friend WithEvents MenuItemOption As MenuItem
-#End Region 'ñÅÉÅjÉÖÅ[
+#End Region 'メニュー
 End Class

@@ -34,11 +34,11 @@ Partial Public Class frmPLLIB
                 Dim result As MsgBoxResult = MsgBox("ライブラリを保存して終了しますか？", MsgBoxStyle.Question + MsgBoxStyle.YesNoCancel + MsgBoxStyle.DefaultButton1)
                 bCancelClose = False
                 If result = MsgBoxResult.Yes Then
-                    Dim n As String
+                    Dim sFile As String
                     If sCurrentFolder <> "" And sCurrentLibFile <> "" Then
-                        n = common.GetDir(sCurrentFolder) & sCurrentLibFile
+                        sFile = common.GetDir(sCurrentFolder) & sCurrentLibFile
                         ' A read-only file or a failed save cancels the close to keep the edits.
-                        If Trim(n) = "" OrElse common.IsReadOnry(n, "") OrElse Not modFile.SaveCsvFile(Me.dgrPLLIB, n) Then
+                        If Trim(sFile) = "" OrElse common.IsReadOnry(sFile, "") OrElse Not modFile.SaveCsvFile(Me.dgrPLLIB, sFile) Then
                             bCancelClose = True
                             e.Cancel = True
                             Exit Sub
@@ -46,8 +46,8 @@ Partial Public Class frmPLLIB
                     Else
                         ' SaveList returns the chosen path. An empty result means no file was
                         ' written, so the close is cancelled to keep the edits.
-                        n = SaveList(sender)    'CSVへ保存
-                        If Trim(n) = "" Then
+                        sFile = SaveList(sender)    'CSVへ保存
+                        If Trim(sFile) = "" Then
                             bCancelClose = True
                             e.Cancel = True
                             Exit Sub
@@ -157,7 +157,7 @@ Partial Public Class frmPLLIB
     Private Sub frmPLLIB_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
     End Sub
 
-    Private Sub MenuItemMenuItemVer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemVer.Click
+    Private Sub MenuItemVer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemVer.Click
         TopMost番組情報(False)
         MsgBox("PLAYLISTライブラリ 【PLLIB】 ver.0.51", MsgBoxStyle.Information)
         TopMost番組情報(True)
@@ -202,14 +202,14 @@ Partial Public Class frmPLLIB
 
         ' Only columns 9 to 11 are renamed in place. Any other column falls back to column 7, the
         ' path column the batch rename also uses.
-        If m < 9 Or m > 11 Then
-            m = 7
+        If m < 列.字幕ファイル Or m > 列.ログファイル Then
+            m = 列.STREAM
         End If
 
         Dim dt1 As DataTable = Me.dgrPLLIB.DataSource
         Dim tsc As DataGridColumnStyle = Me.dgrPLLIB.TableStyles(dt1.TableName).GridColumnStyles(m)
         Dim sEdit As String
-        Dim sTitle As String
+        Dim sDir As String
         Dim sPath As String = dgrPLLIB.Item(n, m)
         If File.Exists(sPath) = False Then
             MsgBox("変更元のファイルが存在しません。" & vbCrLf & sPath & vbCrLf, MsgBoxStyle.Exclamation + MsgBoxStyle.SystemModal)
@@ -227,10 +227,10 @@ Partial Public Class frmPLLIB
                 If File.Exists(sEdit) = True Then
                     MsgBox("ファイルは既に存在します。ファイル名を変更できません。" & vbCrLf & vbCrLf & "元：" & sPath & vbCrLf & "新：" & sEdit & vbCrLf, MsgBoxStyle.Exclamation + MsgBoxStyle.SystemModal)
                 Else
-                    sTitle = System.IO.Path.GetDirectoryName(sEdit)
-                    If Directory.Exists(sTitle) = False Then
-                        If MsgBox("フォルダが存在しません。フォルダを作成しますか？" & vbCrLf & vbCrLf & sTitle, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.SystemModal) = MsgBoxResult.Yes Then
-                            Directory.CreateDirectory(sTitle)
+                    sDir = System.IO.Path.GetDirectoryName(sEdit)
+                    If Directory.Exists(sDir) = False Then
+                        If MsgBox("フォルダが存在しません。フォルダを作成しますか？" & vbCrLf & vbCrLf & sDir, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.SystemModal) = MsgBoxResult.Yes Then
+                            Directory.CreateDirectory(sDir)
                         Else
                             ' The jump goes past the rename but still reaches the
                             ' TopMost番組情報(True) call at END_SUB.
@@ -255,7 +255,7 @@ END_SUB:
         TopMost番組情報(True)
     End Sub
 
-    Private Sub MenuItemRename2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemRenameBatch.Click, MenuItemRenameEx.Click
+    Private Sub MenuItemRenameBatch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemRenameBatch.Click, MenuItemRenameEx.Click
 
         Dim sFilter As String
         Dim sSort As String
@@ -278,7 +278,7 @@ END_SUB:
                 GoTo END_SUB
             End If
         Else
-            Dim sTitle As String
+            Dim sDir As String
             Dim sExt As String
             Dim sFile As String
             Dim sNewFile As String
@@ -312,10 +312,10 @@ END_SUB:
                     ' goes on. x counts only the renames that succeeded.
                     Try
                         If Me.dgrPLLIB.IsSelected(i) Then
-                            sPath = dgrPLLIB.Item(i, 7)
+                            sPath = dgrPLLIB.Item(i, 列.STREAM)
                             If File.Exists(sPath) = True Then
-                                sTitle = System.IO.Path.GetDirectoryName(sPath)
-                                sTitle = common.GetDir(sTitle)
+                                sDir = System.IO.Path.GetDirectoryName(sPath)
+                                sDir = common.GetDir(sDir)
                                 sExt = System.IO.Path.GetExtension(sPath)
                                 sFile = System.IO.Path.GetFileName(sPath)
                                 ' This strips the extension. For example, "a.m2ts" becomes "a".
@@ -323,21 +323,21 @@ END_SUB:
                                 If bExt = True Then
                                     ' The entered extension gets a dot added, so "m2ts" gives
                                     ' "name.m2ts".
-                                    sNewFile = sTitle & sNewFile & "." & sExtension
+                                    sNewFile = sDir & sNewFile & "." & sExtension
                                 Else
-                                    sFileTitle = Me.dgrPLLIB.Item(i, 15)
+                                    sFileTitle = Me.dgrPLLIB.Item(i, 列.元ファイル名)
                                     ' Title-only mode builds the name from column 1 plus a
                                     ' sequence number from the last three characters of column 14.
                                     ' Example: title "News", column 14 ending "002", extension
                                     ' ".ts" gives "News2.ts". A number of 1 or less adds nothing.
                                     If bファイル名称タイトルのみ Then
-                                        If Trim(sFileTitle) = "" OrElse sFile = Me.dgrPLLIB.Item(i, 15) Then
+                                        If Trim(sFileTitle) = "" OrElse sFile = Me.dgrPLLIB.Item(i, 列.元ファイル名) Then
                                             Dim nCount As Integer
                                             ' Val reads the last three characters as a number, so
                                             ' "002" gives 2 and non-digits give 0.
-                                            nCount = Val(Strings.Right(Me.dgrPLLIB.Item(i, 14), 3))
+                                            nCount = Val(Strings.Right(Me.dgrPLLIB.Item(i, 列.No), 3))
 
-                                            sNewFile = sTitle & Me.dgrPLLIB.Item(i, 1)
+                                            sNewFile = sDir & Me.dgrPLLIB.Item(i, 列.番組名)
                                             If bファイル名一括変更通番抑止 = False Then
                                                 sNewFile = sNewFile & IIf(nCount > 1, nCount, "")
                                             End If
@@ -347,18 +347,18 @@ END_SUB:
                                             ' Column 15 holds a whole earlier file name, extension
                                             ' included, so this restores that name in the same
                                             ' folder.
-                                            sNewFile = sTitle & sFileTitle
+                                            sNewFile = sDir & sFileTitle
                                             bRegFlg = False
                                         End If
                                     Else
-                                        If Trim(sFileTitle) = "" OrElse sFile = Me.dgrPLLIB.Item(i, 15) Then
+                                        If Trim(sFileTitle) = "" OrElse sFile = Me.dgrPLLIB.Item(i, 列.元ファイル名) Then
                                             ' With title only off, the title is appended to the
                                             ' old name. Example: "rec01.ts" with title "News"
                                             ' gives "rec01_News.ts".
-                                            sNewFile = sTitle & sNewFile & "_" & Me.dgrPLLIB.Item(i, 1) & sExt
+                                            sNewFile = sDir & sNewFile & "_" & Me.dgrPLLIB.Item(i, 列.番組名) & sExt
                                             bRegFlg = True
                                         Else
-                                            sNewFile = sTitle & sFileTitle
+                                            sNewFile = sDir & sFileTitle
                                             bRegFlg = False
                                         End If
                                     End If
@@ -367,16 +367,16 @@ END_SUB:
                                 If sNewFile <> sPath AndAlso sNewFile <> "" Then
                                     If File.Exists(sNewFile) = True Then
                                         MsgBox("ファイルは既に存在します。ファイル名を変更できません。" & vbCrLf & vbCrLf & "元：" & sPath & vbCrLf & "新：" & sNewFile & vbCrLf, MsgBoxStyle.Exclamation + MsgBoxStyle.SystemModal)
-                                    ElseIf bRegFlg AndAlso Trim(dgrPLLIB.Item(i, 1)) = "" Then
+                                    ElseIf bRegFlg AndAlso Trim(dgrPLLIB.Item(i, 列.番組名)) = "" Then
                                     Else
                                         Rename(sPath, sNewFile)
-                                        dgrPLLIB.Item(i, 7) = sNewFile
+                                        dgrPLLIB.Item(i, 列.STREAM) = sNewFile
                                         ' The name before renaming goes into column 15, so the
                                         ' next run can rename the file back. That is how the
                                         ' command toggles between with-title and without-title
                                         ' names.
                                         If bRegFlg Then
-                                            dgrPLLIB.Item(i, 15) = sFile
+                                            dgrPLLIB.Item(i, 列.元ファイル名) = sFile
                                         End If
                                         x = x + 1
                                     End If
@@ -508,7 +508,7 @@ END_SUB:
     End Sub
 
     Private Sub MenuItemStreamInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItemStreamInfo.Click, mniStreamInfo.Click, MenuItemPlayList.Click, mniPlayList.Click
-        Dim isPlayList As Boolean
+        Dim bStream As Boolean
         Dim nRowIndex As Integer
         Dim n As Integer
         Dim b As Boolean
@@ -518,9 +518,9 @@ END_SUB:
 
         ' Only items with exactly this caption pass True to SetInfo. The other items pass False.
         If sender.text = "STREAM情報取得(&G)" Then
-            isPlayList = True
+            bStream = True
         Else
-            isPlayList = False
+            bStream = False
         End If
 
         nRowCount = Me.dgrPLLIB.BindingContext(Me.dgrPLLIB.DataSource, Me.dgrPLLIB.DataMember).Count
@@ -531,7 +531,7 @@ END_SUB:
         ' keeps the choice attached to the rows themselves before the view is reset.
         For n = 0 To nRowCount - 1
             If Me.dgrPLLIB.IsSelected(n) Then
-                Me.dgrPLLIB.Item(n, 17) = True
+                Me.dgrPLLIB.Item(n, 列.選択) = True
                 b = True
             End If
         Next
@@ -539,7 +539,7 @@ END_SUB:
         ' With no row selected, only the current row is processed.
         If b = False Then
             nRowIndex = Me.dgrPLLIB.CurrentRowIndex
-            SetInfo(nRowIndex, isPlayList)
+            SetInfo(nRowIndex, bStream)
 
         Else
 
@@ -556,9 +556,9 @@ END_SUB:
             ' are first marked in column 17 while the view is still sorted and filtered. After
             ' clearing, the selection indexes would point at other rows.
             For n = 0 To nRowCount - 1
-                If CBool(Me.dgrPLLIB.Item(n, 17)) = True Then
-                    SetInfo(n, isPlayList)
-                    Me.DataTable1.Rows(n).Item(17) = False
+                If CBool(Me.dgrPLLIB.Item(n, 列.選択)) = True Then
+                    SetInfo(n, bStream)
+                    Me.DataTable1.Rows(n).Item(列.選択) = False
                     ' Progress is counted over all rows of the unfiltered table, for example
                     ' "5/120".
                     Me.StatusBarPanel9.Text = n + 1 & "/" & nRowCount

@@ -123,7 +123,7 @@ Partial Public Class frmPLLIB
                             ' Without stream files, a row is a duplicate when its stream column is
                             ' empty and its playlist column matches. 新情報を残す replaces the old row,
                             ' 旧情報を残す keeps it, and any other method adds a second row.
-                            If row(7) = "" And row(8) = CStr(s) Then
+                            If row(列.STREAM) = "" And row(列.PLAYLIST) = CStr(s) Then
                                 Select Case uマージ方法
                                     Case マージ方法.新情報を残す
                                         row.Delete()
@@ -147,7 +147,7 @@ Partial Public Class frmPLLIB
                             n += 1
                             bExist = False
                             For Each row In DataTable1.Rows
-                                If row(7) = sFileEx Then
+                                If row(列.STREAM) = sFileEx Then
                                     Select Case uマージ方法
                                         Case マージ方法.新情報を残す
                                             row.Delete()
@@ -216,11 +216,11 @@ Partial Public Class frmPLLIB
                 'sInFileが同じ番組の行を検索
                 s = sInFile
                 For Each row In DataTable1.Rows
-                    If row(7) = sInFile Then
+                    If row(列.STREAM) = sInFile Then
                         '出力ファイルだけは上書き変更
-                        row(9) = sOutFile
-                        row(10) = sMidFile
-                        row(11) = sLogFile
+                        row(列.字幕ファイル) = sOutFile
+                        row(列.中間ファイル) = sMidFile
+                        row(列.ログファイル) = sLogFile
                         bExist = True
                         Exit For
                     End If
@@ -233,11 +233,11 @@ Partial Public Class frmPLLIB
                 If bExist = False And Trim(sPLFile) <> "" Then
                     s = sPLFile
                     For Each row In DataTable1.Rows
-                        If row(8) = sPLFile Then
+                        If row(列.PLAYLIST) = sPLFile Then
                             '出力ファイルだけは上書き変更
-                            row(9) = sOutFile
-                            row(10) = sMidFile
-                            row(11) = sLogFile
+                            row(列.字幕ファイル) = sOutFile
+                            row(列.中間ファイル) = sMidFile
+                            row(列.ログファイル) = sLogFile
                             bExist = True
                             Exit For
                         End If
@@ -252,11 +252,11 @@ Partial Public Class frmPLLIB
                     'sMidFileが同じ番組の行を検索
                     s = sMidFile
                     For Each row In DataTable1.Rows
-                        If row(7) = sMidFile Then
+                        If row(列.STREAM) = sMidFile Then
                             '出力ファイルだけは上書き変更
-                            row(9) = sOutFile
-                            row(10) = sMidFile
-                            row(11) = sLogFile
+                            row(列.字幕ファイル) = sOutFile
+                            row(列.中間ファイル) = sMidFile
+                            row(列.ログファイル) = sLogFile
                             bExist = True
                             Exit For
                         End If
@@ -336,7 +336,7 @@ Partial Public Class frmPLLIB
                 'ファイル名の範囲のセルをダブルクリックした場合きた場合、開く
                 Dim i As Integer = dgrPLLIB.CurrentCell.ColumnNumber
                 ' Columns 7 to 11 hold file names.
-                If i >= 7 And i <= 11 Then
+                If i >= 列.STREAM And i <= 列.ログファイル Then
                     OpenStream()
                 Else
                     btnEnd_Click(sender, e) '終了ボタンのクリック処理を呼ぶ
@@ -369,7 +369,7 @@ Partial Public Class frmPLLIB
         If dlgOpen.ShowDialog() = DialogResult.OK Then
             ' Add mode is chosen by the menu caption, so changing that text changes this
             ' behaviour.
-            OpenFile(dlgOpen.FileNames, CType(sender, Object).Text = "追加で開く(&P)")
+            OpenFile(dlgOpen.FileNames, sender.Text = "追加で開く(&P)")
         End If
         TopMost番組情報(True)
     End Sub
@@ -401,7 +401,7 @@ Partial Public Class frmPLLIB
                 bExist = False
                 For Each row In DataTable1.Rows
                     ' A CSV row is a duplicate when both its stream and playlist columns match.
-                    If row(7) = o(7) And row(8) = o(8) Then
+                    If row(列.STREAM) = o(7) And row(列.PLAYLIST) = o(8) Then
                         Select Case uマージ方法
                             Case マージ方法.新情報を残す
                                 row.Delete()
@@ -432,14 +432,14 @@ Partial Public Class frmPLLIB
             ' child-screen mode, unless the user has hidden them. Otherwise they are set to width
             ' 0.
             If (b字幕 And c >= 9) Or b子画面 Then
-                If bColHide(9) = False Then SetColumnWidth(dgrPLLIB, 9, 100)
-                If bColHide(10) = False Then SetColumnWidth(dgrPLLIB, 10, 100)
-                If bColHide(11) = False Then SetColumnWidth(dgrPLLIB, 11, 100)
+                If bColHide(列.字幕ファイル) = False Then SetColumnWidth(dgrPLLIB, 列.字幕ファイル, 100)
+                If bColHide(列.中間ファイル) = False Then SetColumnWidth(dgrPLLIB, 列.中間ファイル, 100)
+                If bColHide(列.ログファイル) = False Then SetColumnWidth(dgrPLLIB, 列.ログファイル, 100)
             Else
                 If b子画面 = False Then
-                    SetColumnWidth(dgrPLLIB, 9, 0)
-                    SetColumnWidth(dgrPLLIB, 10, 0)
-                    SetColumnWidth(dgrPLLIB, 11, 0)
+                    SetColumnWidth(dgrPLLIB, 列.字幕ファイル, 0)
+                    SetColumnWidth(dgrPLLIB, 列.中間ファイル, 0)
+                    SetColumnWidth(dgrPLLIB, 列.ログファイル, 0)
                 End If
             End If
             ShowCount()
@@ -465,7 +465,7 @@ lblError:
             Dim dlgSave As New SaveFileDialog
             '名前を付けて保存
             '初回実行時および名前を付けて実行時はタイトルを作成して保存
-            If sCurrentLibFile = "" Or CType(sender, Object) Is MenuItemSaveName Then
+            If sCurrentLibFile = "" Or sender Is MenuItemSaveName Then
                 ' Save As, or the first save, proposes "SolteVan_" or "PLLIB_" followed by the
                 ' current time as yyMMdd_HHmm.
                 dlgSave.FileName = CStr(IIf(b子画面, "SolteVan_", "PLLIB_") & Format(Now, "yyMMdd_HHmm"))

@@ -76,16 +76,16 @@ Partial Public Class frmPLLIB
         Else
 
             ' An empty (DBNull) cell shows as "".
-            StatusBarPanel1.Text = dgrPLLIB.Item(row, 0).ToString
+            StatusBarPanel1.Text = dgrPLLIB.Item(row, 列.放送局).ToString
 
-            StatusBarPanel2.Text = dgrPLLIB.Item(row, 1).ToString
-            StatusBarPanel3.Text = If(IsDBNull(dgrPLLIB.Item(row, 2)), "", Format(dgrPLLIB.Item(row, 2), "yy/MM/dd"))
-            StatusBarPanel4.Text = dgrPLLIB.Item(row, 3).ToString
-            StatusBarPanel5.Text = dgrPLLIB.Item(row, 4).ToString
-            StatusBarPanel6.Text = dgrPLLIB.Item(row, 5).ToString
+            StatusBarPanel2.Text = dgrPLLIB.Item(row, 列.番組名).ToString
+            StatusBarPanel3.Text = If(IsDBNull(dgrPLLIB.Item(row, 列.録画日)), "", Format(dgrPLLIB.Item(row, 列.録画日), "yy/MM/dd"))
+            StatusBarPanel4.Text = dgrPLLIB.Item(row, 列.曜日).ToString
+            StatusBarPanel5.Text = dgrPLLIB.Item(row, 列.録画時刻).ToString
+            StatusBarPanel6.Text = dgrPLLIB.Item(row, 列.録画時間).ToString
             ' Panel 7 shows column 7 and panel 8 shows column 6. txtStream also reads column 7.
-            StatusBarPanel7.Text = dgrPLLIB.Item(row, 7).ToString
-            StatusBarPanel8.Text = dgrPLLIB.Item(row, 6).ToString
+            StatusBarPanel7.Text = dgrPLLIB.Item(row, 列.STREAM).ToString
+            StatusBarPanel8.Text = dgrPLLIB.Item(row, 列.SIZE).ToString
 
             If bDgr一括処理 Then
                 ShowCount()
@@ -106,8 +106,8 @@ Partial Public Class frmPLLIB
                 txtCell.Text = CStr(vCellValue)
             End If
 
-            txt番組名.Text = dgrPLLIB.Item(row, 1).ToString
-            txtStream.Text = dgrPLLIB(row, 7).ToString
+            txt番組名.Text = dgrPLLIB.Item(row, 列.番組名).ToString
+            txtStream.Text = dgrPLLIB(row, 列.STREAM).ToString
             ' sColName needs an entry for every grid column index.
             ToolTipPL.SetToolTip(txtCell, sColName(col))
             SetTextWidth()
@@ -133,18 +133,18 @@ Partial Public Class frmPLLIB
         Dim b時刻 As Boolean
         Dim n文字数 As Integer
 
-        Dim s開始時刻 As String = dgrPLLIB.Item(row, 4).ToString
-        Dim s秒 As String = dgrPLLIB.Item(row, 5).ToString
+        Dim s開始時刻 As String = dgrPLLIB.Item(row, 列.録画時刻).ToString
+        Dim s録画時間 As String = dgrPLLIB.Item(row, 列.録画時間).ToString
 
         ' These are ordinal string comparisons, so they only reject bad values when times are
         ' zero-padded "HH:mm" and "HH:mm:ss". "24:00" and above fail, and so does any text that
         ' sorts outside the range.
-        If s開始時刻 = "" Or s秒 = "" Then
+        If s開始時刻 = "" Or s録画時間 = "" Then
             b時刻 = False
 
         ElseIf s開始時刻 < "00:00" Or s開始時刻 >= "24:00" Then
             b時刻 = False
-        ElseIf s秒 < "00:00:00" Or s秒 >= "24:00:00" Then
+        ElseIf s録画時間 < "00:00:00" Or s録画時間 >= "24:00:00" Then
             b時刻 = False
         Else
             b時刻 = True
@@ -155,75 +155,75 @@ Partial Public Class frmPLLIB
         End If
 
 
-        Dim s放送順 As String = dgrPLLIB.Item(row, 0).ToString
-        s放送順 = s放送順 & ControlChars.CrLf
+        Dim s番組情報 As String = dgrPLLIB.Item(row, 列.放送局).ToString
+        s番組情報 = s番組情報 & ControlChars.CrLf
 
-        s放送順 = s放送順 & dgrPLLIB.Item(row, 1)
-        s放送順 = s放送順 & ControlChars.CrLf
+        s番組情報 = s番組情報 & dgrPLLIB.Item(row, 列.番組名)
+        s番組情報 = s番組情報 & ControlChars.CrLf
 
-        s放送順 = s放送順 & dgrPLLIB.Item(row, 2)
-        s放送順 = s放送順 & " ("
-        s放送順 = s放送順 & dgrPLLIB.Item(row, 3)
-        s放送順 = s放送順 & ") "
-        s放送順 = s放送順 & s開始時刻
+        s番組情報 = s番組情報 & dgrPLLIB.Item(row, 列.録画日)
+        s番組情報 = s番組情報 & " ("
+        s番組情報 = s番組情報 & dgrPLLIB.Item(row, 列.曜日)
+        s番組情報 = s番組情報 & ") "
+        s番組情報 = s番組情報 & s開始時刻
 
         Try
             ' End time is start plus length, and HH wraps at midnight: "23:30" plus "01:00:00"
             ' shows "00:30:00". The "～" is appended before parsing, so if a parse throws, the
             ' catch keeps the tilde but drops the end time.
-            If b時刻 AndAlso (IsDate(s開始時刻) And IsDate(s秒)) Then
-                s放送順 = s放送順 & "～"
+            If b時刻 AndAlso (IsDate(s開始時刻) And IsDate(s録画時間)) Then
+                s番組情報 = s番組情報 & "～"
                 Dim vTime As DateTime
                 Dim vTime2 As TimeSpan
-                vTime = DateTime.Parse(CStr(dgrPLLIB.Item(row, 4)))
-                vTime2 = TimeSpan.Parse(CStr(dgrPLLIB.Item(row, 5)))
-                s放送順 = s放送順 & Format(vTime.Add(vTime2), "HH:mm:ss")
+                vTime = DateTime.Parse(CStr(dgrPLLIB.Item(row, 列.録画時刻)))
+                vTime2 = TimeSpan.Parse(CStr(dgrPLLIB.Item(row, 列.録画時間)))
+                s番組情報 = s番組情報 & Format(vTime.Add(vTime2), "HH:mm:ss")
             End If
         Catch ex As System.Exception
         End Try
 
-        s放送順 = s放送順 & " <"
-        s放送順 = s放送順 & s秒
-        s放送順 = s放送順 & ">  "
-        s放送順 = s放送順 & dgrPLLIB.Item(row, 6)
-        s放送順 = s放送順 & " "
+        s番組情報 = s番組情報 & " <"
+        s番組情報 = s番組情報 & s録画時間
+        s番組情報 = s番組情報 & ">  "
+        s番組情報 = s番組情報 & dgrPLLIB.Item(row, 列.SIZE)
+        s番組情報 = s番組情報 & " "
 
-        Dim s放送局 As String = CStr(dgrPLLIB.Item(row, 16))
-        If s放送局 <> "" Then
-            s放送順 = s放送順 & "["
-            s放送順 = s放送順 & s放送局
-            s放送順 = s放送順 & "]"
+        Dim sPacket As String = CStr(dgrPLLIB.Item(row, 列.Packet))
+        If sPacket <> "" Then
+            s番組情報 = s番組情報 & "["
+            s番組情報 = s番組情報 & sPacket
+            s番組情報 = s番組情報 & "]"
         End If
-        s放送順 = s放送順 & ControlChars.CrLf
+        s番組情報 = s番組情報 & ControlChars.CrLf
 
         Dim s番組説明 As String
-        s番組説明 = CStr(dgrPLLIB.Item(row, 12))
+        s番組説明 = CStr(dgrPLLIB.Item(row, 列.番組内容))
         If Trim(s番組説明) <> "" Then
-            s放送順 = s放送順 & s番組説明
-            s放送順 = s放送順 & ControlChars.CrLf
+            s番組情報 = s番組情報 & s番組説明
+            s番組情報 = s番組情報 & ControlChars.CrLf
         End If
 
-        Dim s番組情報 As String
-        s番組情報 = CStr(dgrPLLIB.Item(row, 8))
-        If Trim(s番組情報) <> "" Then
-            s放送順 = s放送順 & s番組情報
-            s放送順 = s放送順 & ControlChars.CrLf
+        Dim sPlayList As String
+        sPlayList = CStr(dgrPLLIB.Item(row, 列.PLAYLIST))
+        If Trim(sPlayList) <> "" Then
+            s番組情報 = s番組情報 & sPlayList
+            s番組情報 = s番組情報 & ControlChars.CrLf
         End If
 
-        s放送順 = s放送順 & dgrPLLIB.Item(row, 7)
+        s番組情報 = s番組情報 & dgrPLLIB.Item(row, 列.STREAM)
 
         ' Column 9 is preferred, and column 10 is used only when column 9 is blank.
         If b字幕 Then
             Dim s字幕 As String
-            s字幕 = CStr(dgrPLLIB.Item(row, 9))
+            s字幕 = CStr(dgrPLLIB.Item(row, 列.字幕ファイル))
             If Trim(s字幕) <> "" Then
-                s放送順 = s放送順 & ControlChars.CrLf
-                s放送順 = s放送順 & s字幕
+                s番組情報 = s番組情報 & ControlChars.CrLf
+                s番組情報 = s番組情報 & s字幕
             Else
-                s字幕 = CStr(dgrPLLIB.Item(row, 10))
+                s字幕 = CStr(dgrPLLIB.Item(row, 列.中間ファイル))
                 If Trim(s字幕) <> "" Then
-                    s放送順 = s放送順 & ControlChars.CrLf
-                    s放送順 = s放送順 & s字幕
+                    s番組情報 = s番組情報 & ControlChars.CrLf
+                    s番組情報 = s番組情報 & s字幕
                 End If
             End If
         End If
@@ -236,18 +236,18 @@ Partial Public Class frmPLLIB
             If bToolTipCellOnly Then
                 ToolTipDG.SetToolTip(dgrPLLIB, txtCell.Text)
             Else
-                ToolTipDG.SetToolTip(dgrPLLIB, s放送順)
+                ToolTipDG.SetToolTip(dgrPLLIB, s番組情報)
             End If
         End If
 
         Dim s追加情報 As String
-        s追加情報 = CStr(dgrPLLIB(row, 13))
+        s追加情報 = CStr(dgrPLLIB(row, 列.詳細情報))
         If Trim(s追加情報) <> "" Then
-            s放送順 = s放送順 & ControlChars.CrLf
-            s放送順 = s放送順 & s追加情報
+            s番組情報 = s番組情報 & ControlChars.CrLf
+            s番組情報 = s番組情報 & s追加情報
         End If
 
-        If Not IsNothing(frm番組情報ins) Then frm番組情報ins.txt番組情報.Text = s放送順
+        If Not IsNothing(frm番組情報ins) Then frm番組情報ins.txt番組情報.Text = s番組情報
     End Sub
 
 

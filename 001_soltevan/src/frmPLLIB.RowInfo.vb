@@ -22,18 +22,18 @@ Partial Public Class frmPLLIB
                 oInfo = PL取得.番組情報取得(sFile)
             End If
 
-            Call SetInfo(I, 0, oInfo.放送局, bStream)
-            Call SetInfo(I, 1, oInfo.番組名, bStream)
-            Call SetInfo(I, 2, oInfo.録画日, bStream)
-            Call SetInfoDateTime(I, 3, oInfo.録画日, "ddd", bStream)
-            Call SetInfo(I, 4, oInfo.録画時刻, bStream)
-            Call SetInfo(I, 5, oInfo.録画時間, bStream)
-            If (bStream) Then Call SetInfoSize(I, 6, oInfo.SIZE)
-            Call SetInfo(I, 12, oInfo.番組内容, bStream)
-            Call SetInfo(I, 13, oInfo.詳細情報, bStream)
+            Call SetInfo(I, 列.放送局, oInfo.放送局, bStream)
+            Call SetInfo(I, 列.番組名, oInfo.番組名, bStream)
+            Call SetInfo(I, 列.録画日, oInfo.録画日, bStream)
+            Call SetInfoDateTime(I, 列.曜日, oInfo.録画日, "ddd", bStream)
+            Call SetInfo(I, 列.録画時刻, oInfo.録画時刻, bStream)
+            Call SetInfo(I, 列.録画時間, oInfo.録画時間, bStream)
+            If (bStream) Then Call SetInfoSize(I, 列.SIZE, oInfo.SIZE)
+            Call SetInfo(I, 列.番組内容, oInfo.番組内容, bStream)
+            Call SetInfo(I, 列.詳細情報, oInfo.詳細情報, bStream)
             ' A zero packet count formats to an empty string under "#", so the column is left
             ' unchanged.
-            If (bStream) Then Call SetInfo(I, 16, Format(oInfo.Packet, "#"), bStream)
+            If (bStream) Then Call SetInfo(I, 列.Packet, Format(oInfo.Packet, "#"), bStream)
         Catch ex As Exception
             MsgBox(ex.ToString, vbCritical)
         End Try
