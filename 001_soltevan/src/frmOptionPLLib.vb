@@ -107,7 +107,7 @@ Public Class frmOptionPLLib
         bAutoStreamInfo = chkAutoStreamInfo.Checked
 
         ' 一時配列クリア
-        For num = 0 To 17
+        For num = 0 To COL_NUM
             bAutoSize(num) = False
             bStreamInfo(num) = False
         Next
@@ -143,7 +143,7 @@ Public Class frmOptionPLLib
 
     Private Sub TrackBar1_Scroll_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
         ' Value / 2 gives the same seconds as Value * 500 / 1000.
-        lblToolTipTime.Text = Format(CType(TrackBar1.Value / 2, Double), "0.0") & " s"
+        lblToolTipTime.Text = Format(TrackBar1.Value / 2, "0.0") & " s"
     End Sub
 
 
@@ -153,7 +153,7 @@ Public Class frmOptionPLLib
 
     Private Sub frmOptionPLLib_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Runs on both OK and Cancel, so the last tab shown is always remembered.
-        nページ = CType(tabOption.SelectedIndex, Integer)
+        nページ = tabOption.SelectedIndex
     End Sub
 
     Private Sub TrackBar番組情報画面FontSize_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar番組情報画面FontSize.Scroll
