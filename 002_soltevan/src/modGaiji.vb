@@ -37,7 +37,6 @@ Module modGaiji
 		Dim pos As Integer
 		Dim ptr As Integer
 		Dim size As Integer
-		Dim j As Integer
 		Dim k As Integer
 		For i As Integer = 0 To GetDRCS.NumberOfCode - 1
 			If CLng(alloc) * i < 0 OrElse CLng(alloc) * i + 8 > limit Then
@@ -50,18 +49,17 @@ Module modGaiji
 				Exit For
 			End If
 			pos = alloc * i + 1
-			j = i
 			With GetDRCS
-				.Pattern(j).CharacterCode = DA(pos) * 256 + DA(pos + 1)
-				.Pattern(j).Width = DA(pos + 5)
-				.Pattern(j).Height = DA(pos + 6)
+				.Pattern(i).CharacterCode = DA(pos) * 256 + DA(pos + 1)
+				.Pattern(i).Width = DA(pos + 5)
+				.Pattern(i).Height = DA(pos + 6)
 
-				size = CInt(CInt(.Pattern(j).Width) * .Pattern(j).Height / 4)
-				ReDim .Pattern(j).patternData(size - 1)
+				size = CInt(CInt(.Pattern(i).Width) * .Pattern(i).Height / 4)
+				ReDim .Pattern(i).patternData(size - 1)
 
 				pos = alloc * i + 8
 				For k = 0 To size - 1
-					.Pattern(j).patternData(k) = DA(pos + k)
+					.Pattern(i).patternData(k) = DA(pos + k)
 				Next
 			End With
 		Next

@@ -1591,7 +1591,6 @@ Module mod字幕抽出
                     Exit Sub
                 End If
             End If
-            bytArr(0) = 0
         End If
         bytArr(0) = WX1
         If WX1 = &HD And _
@@ -1606,7 +1605,6 @@ Module mod字幕抽出
         If b中型半角 And _
            SZ = 文字サイズ.中型 Then
             sBuf = StrConv(sBuf, VbStrConv.Narrow)
-            bytArr = Encoding.GetEncoding(文字コード.EUC).GetBytes(sBuf)
             WriteString(I, RX1, 0, sBuf, True)
             Exit Sub
         End If
@@ -1657,7 +1655,6 @@ Module mod字幕抽出
         If b中型半角 And _
            SZ = 文字サイズ.中型 Then
             sBuf = StrConv(sBuf, VbStrConv.Narrow)
-            bytArr = Encoding.GetEncoding(文字コード.EUC).GetBytes(sBuf)
             WriteString(I, RX1, 0, sBuf, True)
             Exit Sub
         End If
